@@ -1,0 +1,49 @@
+Partial Class formRemote
+	Inherits System.Windows.Forms.Form
+#Region "Windows フォーム デザイナで生成されたコード "
+	Public WithEvents R_purge As System.Windows.Forms.Button
+	Public WithEvents M_copy As System.Windows.Forms.Button
+	Public WithEvents M_delete As System.Windows.Forms.Button
+	Public WithEvents M_create As System.Windows.Forms.Button
+	Public WithEvents M_exchange As System.Windows.Forms.Button
+	Public WithEvents Label3 As System.Windows.Forms.Label
+	Public WithEvents Frame27 As System.Windows.Forms.GroupBox
+	Public WithEvents cmdAddLicence As System.Windows.Forms.Button
+	Public WithEvents txtLicence As System.Windows.Forms.TextBox
+	Public WithEvents Frame19 As System.Windows.Forms.GroupBox
+	Public WithEvents cmdSaveLicence As System.Windows.Forms.Button
+	Public WithEvents cmdReadLicence As System.Windows.Forms.Button
+	Public WithEvents Frame17 As System.Windows.Forms.GroupBox
+	Public WithEvents _SSTab1_TabPage3 As System.Windows.Forms.TabPage
+	Public WithEvents frameFileUpload As System.Windows.Forms.GroupBox
+	Public WithEvents frameBatch As System.Windows.Forms.GroupBox
+	Public WithEvents FUNC_41 As System.Windows.Forms.Button
+	Public WithEvents frameFileDownload As System.Windows.Forms.GroupBox
+	Public WithEvents _Command13_1 As System.Windows.Forms.Button
+	Public WithEvents _Command13_0 As System.Windows.Forms.Button
+	Public WithEvents frameFilePurge As System.Windows.Forms.GroupBox
+	Public WithEvents _Command14_5 As System.Windows.Forms.Button
+	Public WithEvents _Command14_4 As System.Windows.Forms.Button
+	Public WithEvents _Command14_3 As System.Windows.Forms.Button
+	Public WithEvents _Command14_2 As System.Windows.Forms.Button
+	Public WithEvents _Command14_1 As System.Windows.Forms.Button
+	Public WithEvents Frame30 As System.Windows.Forms.GroupBox
+	Public WithEvents frmLog As System.Windows.Forms.GroupBox
+	Public WithEvents _SSTab1_TabPage4 As System.Windows.Forms.TabPage
+	Public WithEvents SSTab1 As System.Windows.Forms.TabControl
+	Public WithEvents Timer4 As System.Windows.Forms.Timer
+	Public WithEvents comm_break As System.Windows.Forms.Button
+	Public WithEvents Label4 As System.Windows.Forms.Label
+	Public WithEvents C_module As System.Windows.Forms.Label
+	Public WithEvents Label65 As System.Windows.Forms.Label
+	Public WithEvents MP_NM As System.Windows.Forms.Label
+	Public WithEvents P_NO_D As System.Windows.Forms.Label
+	Public WithEvents Label45 As System.Windows.Forms.Label
+	Public WithEvents CNT_CD As System.Windows.Forms.Label
+	Public WithEvents Label17 As System.Windows.Forms.Label
+	Public WithEvents Command13 As Microsoft.VisualBasic.Compatibility.VB6.ButtonArray
+	Public WithEvents Command14 As Microsoft.VisualBasic.Compatibility.VB6.ButtonArray
+	Public WithEvents FUNC8_1_CHR As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+	Public WithEvents FUNC_D1 As Microsoft.VisualBasic.Compatibility.VB6.RadioButtonArray
+#End Region 
+End Class
