@@ -759,4 +759,12 @@ ERR:
 #End Region
 
 
+    ''' <summary>
+    ''' display_type (remote_class11): shows the window in its normal size (flg True) or hides it,
+    ''' as an automation start leaves it.
+    ''' </summary>
+    Public Sub disp_type(ByVal flg As Boolean)
+        If flg Then Me.WindowState = FormWindowState.Normal
+        Me.Visible = flg
+    End Sub
 End Class

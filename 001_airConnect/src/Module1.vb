@@ -17,8 +17,7 @@ Module Module1
 
             Dim myName As Reflection.AssemblyName = currentAssembly.GetName()
 
-            ' StartMode is always 0 here; the mode argument is not used.
-            Me.StartMode = 0
+            Me.StartMode = mode
             Me.AssemblyName = myName.Name
             ' Registry.GetValue returns Nothing when the key itself is missing, so ToString throws
             ' and the catch leaves DirectoryPath empty. A missing value under an existing key
@@ -40,6 +39,9 @@ Module Module1
     Public Const vbSModeStandalone = 0
     Public Const vbSModeAutomation = 1
     Public App As sApp
+    Public Const CR As String = vbCr
+    Public Const LF As String = vbLf
+    Public Const main_machine_name As String = "AF930"
 
     '*ANSIキャラクタ専用Api関数
     Declare Function GetPrivateProfileInt Lib "kernel32" Alias "GetPrivateProfileIntA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal nDefault As Integer, ByVal lpFileName As String) As Integer
@@ -100,8 +102,8 @@ Module Module1
     PUBLIC Temp_Para_2 As _S_ParaChr_2       'Minpara 共通用
 
     PUBLIC File_MODE As String          'TCP選択用 Class?
-    PUBLIC Send_Para() As String        'データ送信用カンマ区切り Class?
-    PUBLIC Send_Para2() As String       'データ送信用カンマ区切り Class?
+    PUBLIC Send_Para(31) As String        'データ送信用カンマ区切り Class?
+    PUBLIC Send_Para2(31) As String       'データ送信用カンマ区切り Class?
     PUBLIC File_ACT As String           'UNIV_CMD時のPET->C変換用 Class?
     PUBLIC iEDIT As Short            '家計簿 起動時初期化用 Class?
     PUBLIC iEDIT_P As Short          '文書 起動時初期化用 Class?
@@ -118,6 +120,7 @@ Module Module1
     PUBLIC command_err As String      'AF930のCOM制御用 Class?
     PUBLIC command_str As String      'AF930のCOM制御用 Class?
     PUBLIC command_str2 As String      'AF930のCOM制御用 Class?
+    PUBLIC Send_Str As String          'TI_Func送信用
     PUBLIC command_sum As Integer     'AF930のCOM制御用 Class?
     PUBLIC time_out As Boolean        'AF930のCOM制御用 Class?
     PUBLIC over_min As Short          'AF930のCOM制御用 Class?
@@ -145,6 +148,8 @@ Module Module1
     PUBLIC socket_no As Short         'TCP通信状態管理 Class
     PUBLIC TIME_OUT_SEC As Short      'TCPデータタイムアウト値保持
     PUBLIC COM_MODE As Short          'COM1/COM2 Enum化後、起動時初期化要
+    Public Const ETHERNET As Short = 1    'COM_MODE: LAN/WLAN (WinSock)
+    Public Const USB As Short = 3         'COM_MODE: USB
     PUBLIC time_out2 As Boolean       'データ送受信のタイムアウト値保持 Class?
     PUBLIC time_out3 As Boolean       'データ送受信のタイムアウト値保持 Class?
     PUBLIC winsock_complete As Boolean  'TCPデータ転送完了確認 Class
@@ -171,9 +176,9 @@ Module Module1
     PUBLIC Etr2IPAddress As String    'Etr2通信設定／転送 指定ポートサービス　IPOアドレス
     PUBLIC Etr2Port As String         'Etr2通信設定／転送 指定ポートサービス　ポート番号
     PUBLIC Etr2StartFlag As Boolean       'Etr2通信設定／転送 開始フラグ
-    PUBLIC Etr2e_type As Microsoft.VisualBasic.Compatibility.VB6.FixedLengthString            'Etr2転送 種別　6byte
-    PUBLIC Etr2e_soft As Microsoft.VisualBasic.Compatibility.VB6.FixedLengthString            'Etr2転送 ソフトバージョン ”00.00” 5byte
-    PUBLIC Etr2e_hard As Microsoft.VisualBasic.Compatibility.VB6.FixedLengthString            'Etr2転送 ハードバージョン ”00.00” 5byte
+    PUBLIC Etr2e_type As New Microsoft.VisualBasic.Compatibility.VB6.FixedLengthString(6)            'Etr2転送 種別　6byte
+    PUBLIC Etr2e_soft As New Microsoft.VisualBasic.Compatibility.VB6.FixedLengthString(5)            'Etr2転送 ソフトバージョン ”00.00” 5byte
+    PUBLIC Etr2e_hard As New Microsoft.VisualBasic.Compatibility.VB6.FixedLengthString(5)            'Etr2転送 ハードバージョン ”00.00” 5byte
     PUBLIC Winsock2_Flg As Boolean        'Etr転送(winsock2) End/Error フラグ
     PUBLIC YSV_flag As Boolean        'Purge
     PUBLIC Com_flag As Boolean        'Purge
@@ -183,9 +188,9 @@ Module Module1
     PUBLIC ether_msg As String        'Purge
     PUBLIC winsock2_num As Integer    'Purge
     '
-    PUBLIC pcfile() As String         'TreeView file
-    PUBLIC rtfile() As String         'TreeView file
-    PUBLIC mfolder() As String            'TreeView maker
+    PUBLIC pcfile(2047) As String         'TreeView file
+    PUBLIC rtfile(2047) As String         'TreeView file
+    PUBLIC mfolder(2047) As String            'TreeView maker
     PUBLIC Para_Rcv_Flag As Boolean       'TCP Function flag
     PUBLIC Para_Get_Flag As Short
     PUBLIC Display_Flag As Boolean        'COM Function flag
@@ -198,7 +203,7 @@ Module Module1
     PUBLIC LnOnFlag As Boolean
     PUBLIC LnCurFold As String        ' B4 Function
     PUBLIC com_check_flag As Boolean      'Function用
-    PUBLIC Find_Data() As String      'Find Module
+    PUBLIC Find_Data(9) As String      'Find Module
     PUBLIC FileFolder_Full As String  'File_list()
     PUBLIC SI_reset_flag As String    'File_list()
     PUBLIC FileFolder_List_Flag As Boolean    'File_list()
@@ -259,6 +264,7 @@ Module Module1
         ' airConnectの多重起動チェック用ミューテックスオブジェクト生成
         ' 第1引数をTrueにすると、このオブジェクトの所有権を呼び出し元のスレッドに与える
         COM_form_shown = False
+        App = New sApp(App.StartMode)
         Dim mt As New System.Threading.Mutex( _
          True, "AZ990_airConnect")
 

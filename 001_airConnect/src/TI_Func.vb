@@ -8,7 +8,7 @@ Module TI_Func
     Public func_c00_fold(2048) As String
     Public func_c00_file(2048) As String
     ''' <summary>
-    ''' Opens a listing session. Returns True only when Command_Send2 returns 1; any other result or
+    ''' Opens a listing session. Returns True only when Command_Send2 returns 0; any other result or
     ''' a runtime error ends in err_rtn.
     ''' </summary>
     Public Function func_c00_start() As Boolean
@@ -20,7 +20,7 @@ Module TI_Func
 
         Send_Str = "UC00" & CR & "U" & CR
 
-        If Remote.Command_Send2(Send_Str) <> 1 Then
+        If Remote.Command_Send2(Send_Str) <> 0 Then
             Remote.Reset_ESC()
         Else
             func_c00_start = True
@@ -356,7 +356,7 @@ err_rtn:
         On Error GoTo err_rtn
 
         Send_Str = "UC70" & CR & "U" & CR
-        If Remote.Command_Send2(Send_Str) <> 1 Then
+        If Remote.Command_Send2(Send_Str) <> 0 Then
             Remote.Reset_ESC()
             GoTo err_rtn
         End If

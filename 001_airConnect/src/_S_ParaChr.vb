@@ -825,7 +825,7 @@ Public Class _S_ParaChr
         ' Runs while Moto1K, s_erase_block and s_prm_str are still 0. Their real sizes are set
         ' only after it returns, so anything this call derives from _siz sees them as 0. Moving
         ' those three lines above the call changes what it sees.
-        Init(items.max)
+        MyBase.Init(items.max)
         ' &H800 = 2048, the sum of all entries set above.
         _siz(items.Moto1K) = &H800
         ' Element size for the indexed s_erase_block property; 224 / 16 = 14 elements in

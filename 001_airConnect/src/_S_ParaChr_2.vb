@@ -96,7 +96,7 @@ Public Class _S_ParaChr_2
 
         ' Runs while Moto1K_2 is still 0. Its &H800 size is set only after this call returns, as
         ' in _S_ParaChr.
-        Init(items.max)
+        MyBase.Init(items.max)
         _siz(items.Moto1K_2) = &H800
 
     End Sub

@@ -87,7 +87,7 @@ Public Class _E_ParaAll : Inherits clsByte
         ' 1292 bytes is 19 elements of 68 bytes, the Para66 element size set below.
         _siz(items.Para66_array) = 1292
         '----- <最終アイテム処理> -----
-        Init(items.max)
+        MyBase.Init(items.max)
         _siz(items.ParaAll) = 1227
         ' This is the per-element length used by the indexed Para66(index) property, so 68 * 19 =
         ' 1292 matches Para66_array.
@@ -400,7 +400,7 @@ Public Class _E_ParaChr : Inherits clsByte
         _siz(items.e_c_module) = 512
 
         '----- <最終アイテム処理> -----
-        Init(items.max)
+        MyBase.Init(items.max)
         ' This is assigned after Init(items.max), so it does not take part in that call.
         _siz(items.ParaAll) = 1152
 
@@ -464,7 +464,7 @@ Public Class _S_Para1K : Inherits clsByte
         _siz(items.ParaBuf) = 68
 
         '----- <最終アイテム処理> -----
-        Init(items.max)
+        MyBase.Init(items.max)
     End Sub
 
 End Class
@@ -577,7 +577,7 @@ Public Class _S_ParaAll : Inherits clsByte
 
 
         '----- <最終アイテム処理> -----
-        Init(items.max)
+        MyBase.Init(items.max)
         ' This total has to stay equal to the sum of the array and dummy sizes above, so resizing
         ' any of them means updating it.
         _siz(items.ParaAll) = 4096
@@ -669,7 +669,7 @@ Public Class _S_ParaAll_2 : Inherits clsByte
         ' 2176 + 896 = 3072, the ParaAll_2 length set after Init(items.max).
         _siz(items.dummy) = 896
         '----- <最終アイテム処理> -----
-        Init(items.max)
+        MyBase.Init(items.max)
         ' If the dummy or the array size changes, this has to be recalculated to keep the sum.
         _siz(items.ParaAll_2) = 3072
         ' This is the per-element length for the indexed Para66_2(index) property.

@@ -500,12 +500,12 @@ Friend Class formFile
         For ipara = 0 To 31
             ' LSet pads each value with spaces, or cuts it, to the buffer length.
             ParaFileBuf.ParaBuf = LSet(Send_Para(ipara), Len(ParaFileBuf.ParaBuf))
-            FilePut(1, ParaFileBuf.ParaBuf, ipara + 1)
+            FilePut(1, ParaFileBuf.ParaBuf, ipara + 1, True)
         Next ipara
 
         For ipara = 0 To 31
             ParaFileBuf.ParaBuf = LSet(Send_Para2(ipara), Len(ParaFileBuf.ParaBuf))
-            FilePut(1, ParaFileBuf.ParaBuf, ipara + 33)
+            FilePut(1, ParaFileBuf.ParaBuf, ipara + 33, True)
         Next ipara
         FileClose(1)
         Exit Sub
@@ -589,6 +589,93 @@ ErrorHandler:
             End If
         End If
         Return (ret)
+    End Function
+
+    ''' <summary>
+    ''' Downloads a parameter file as Para_Save_HD writes it: records 1 to 32 into Send_Para(0 to
+    ''' 31) and 33 to 64 into Send_Para2(0 to 31), sent with Para_Send ("U61"); the parameters are
+    ''' then read back as Para_Execute does.
+    ''' </summary>
+    Public Function FUNC61_EXECUTE() As Short
+        Dim tbuf As String
+        Dim rbuf As String
+        Dim ipara As Integer
+        Dim sent As Boolean
+        Dim ret As Short
+        Dim result As Integer
+        ret = 0
+        If command_mode > 0 Then
+            tbuf = command_str
+        Else
+            Text1.Text = Trim(Text1.Text)
+            If Text1.Text = "" Then
+                result = MsgBox("File Name ?", MsgBoxStyle.Critical, "File Send")
+                Return (ret)
+            End If
+            If Microsoft.VisualBasic.Right(Dir1.Path, 1) <> "\" Then
+                tbuf = Dir1.Path & "\" & Text1.Text
+            Else
+                tbuf = Dir1.Path & Text1.Text
+            End If
+        End If
+        If Dir(tbuf, FileAttribute.Normal) = "" Then
+            If command_mode > 0 Then
+                command_err = "100:File not found."
+                Me.Close()
+            Else
+                result = MsgBox("File Name ?", MsgBoxStyle.Critical, "File Send")
+            End If
+            Return (ret)
+        End If
+
+        On Error GoTo ErrorHandler
+        FileOpen(1, tbuf, OpenMode.Random, OpenAccess.Read, , 68)
+        ' RTrim drops the spaces LSet added in Para_Save_HD.
+        For ipara = 0 To 31
+            rbuf = Space(68)
+            FileGet(1, rbuf, ipara + 1, True)
+            Send_Para(ipara) = RTrim(rbuf)
+            rbuf = Space(68)
+            FileGet(1, rbuf, ipara + 33, True)
+            Send_Para2(ipara) = RTrim(rbuf)
+        Next ipara
+        FileClose(1)
+        On Error GoTo 0
+
+        ' A failed reset or read-back is reported here; Para_Send reports its own errors.
+        sent = True
+        If Remote.Reset_ESC() = 1 Then
+            sent = Remote.Para_Send()
+            If sent AndAlso Remote.Para_Rcv() Then
+                Remote.Para_Set()
+                Remote.CRT_Set()
+                File_ACT = ""
+                ret = 1
+            End If
+        End If
+        If ret = 0 And sent Then
+            If tout_err_msg = "" Then
+                tout_err_msg = "111:AF930 Time Out 01"
+            End If
+            If command_mode > 0 Then
+                command_err = tout_err_msg
+            Else
+                result = MsgBox(tout_err_msg, MsgBoxStyle.Exclamation, "AF930 ERROR")
+            End If
+        End If
+        If ret = 1 Or command_mode > 0 Then
+            Me.Close()
+        End If
+        Return (ret)
+ErrorHandler:
+        FileClose(1)
+        If command_mode > 0 Then
+            command_err = "101:File access error."
+            Me.Close()
+        Else
+            result = MsgBox(tbuf & vbCrLf & " is not accessible.", MsgBoxStyle.Critical, "File Send")
+        End If
+        Return (0)
     End Function
 
     ''' <summary>
@@ -936,7 +1023,7 @@ FileErrorHandler:
         File_ACT = ""
         If command_err = "" Then
             tbuf2 = UCase(Microsoft.VisualBasic.Right(tbuf, Len(tbuf) - InStrRev(tbuf, "\")))
-            If Check_File_Format(tbuf) <> -1 And Val("&H" & E_ParaChr.e_hard) >= 4485 And (COM_MODE = 1 And COM_MODE = 3) Then
+            If Check_File_Format(tbuf) <> -1 And Val("&H" & E_ParaChr.e_hard) >= 4485 And (COM_MODE = 1 Or COM_MODE = 3) Then
                 Remote.C_file.Text = UCase(tbuf2)
                 Remote.ToolTip1.SetToolTip(Remote.C_file, UCase(tbuf2))
                 Remote.C_File_TargetAction.Text = UCase(tbuf2)

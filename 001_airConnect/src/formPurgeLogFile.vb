@@ -131,7 +131,7 @@ Friend Class formPurgeLogFile
         End If
 
         'ERASE command send(CA:5)
-        sendbuf = "UCA5" & strlogfile & Chr(CR) & "U" & Chr(CR) & Chr(CR)
+        sendbuf = "UCA5" & strlogfile & CR & "U" & CR & CR
         exchange_buf = Remote.Command_SendA(sendbuf)
         If exchange_buf = "" Then
             If command_mode > 0 Then

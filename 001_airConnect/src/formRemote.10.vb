@@ -728,4 +728,121 @@ ERR_:
 		End If
 		Cursor = System.Windows.Forms.Cursors.Default
 	End Sub
+
+	' The code names no command that reads the licence list; UCB6 is chosen beside UCB5 (add) and
+	' UCB7 (licence file). The device answers one "LICENCE,SERIAL" line per licence, then "[C]".
+	Const LICENCE_READ_CMD As String = "UCB6"
+
+	''' <summary>
+	''' Fills lstLicence from the device. In mode 155 (read_licence) the list text also goes to
+	''' command_str.
+	''' </summary>
+	Public Sub cmdReadLicence_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdReadLicence.Click
+		Dim save_mode As Short
+		Dim tmp As String = ""
+		Dim line As String
+		Dim itm As System.Windows.Forms.ListViewItem
+
+		If command_mode <> 0 And command_mode <> 155 Then
+			MsgBox("Other command executing." & vbCrLf & "AF930 is busy.", MsgBoxStyle.Critical, "AF930 ERROR")
+			Exit Sub
+		End If
+		save_mode = command_mode
+		If command_mode = 0 Then command_mode = -1
+		Cursor = System.Windows.Forms.Cursors.WaitCursor
+		Call Key_onoff(0)
+		Call LicenceTab_Enable(False)
+		tout_err_msg = ""
+		If Reset_ESC() = 1 Then tmp = Command_Send(LICENCE_READ_CMD & vbCr & "U" & vbCr)
+		If tmp = "" Then
+			If tout_err_msg = "" Then tout_err_msg = "111:AF930 Time Out 01"
+			If command_mode > 0 Then
+				command_err = tout_err_msg
+			Else
+				MsgBox(tout_err_msg, MsgBoxStyle.Critical, "AF930 ERROR")
+			End If
+		ElseIf InStr(tmp, "%") = 0 Then
+			' A "%" reply has already been reported by Command_Send.
+			tmp = Strings.Left(tmp, InStr(tmp & "[C]", "[C]") - 1)
+			lstLicence.Items.Clear()
+			For Each line In Split(tmp, vbCrLf)
+				If line <> "" Then
+					itm = lstLicence.Items.Add(Strings.Left(line, InStr(line & ",", ",") - 1))
+					itm.SubItems.Add(Mid(line, InStr(line & ",", ",") + 1))
+				End If
+			Next
+			If command_mode = 155 Then command_str = tmp
+		End If
+		Call Key_onoff(1)
+		Call LicenceTab_Enable(True)
+		command_mode = save_mode
+		Cursor = System.Windows.Forms.Cursors.Default
+	End Sub
+
+	Private Sub cmdSaveLicence_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSaveLicence.Click
+		If command_mode <> 0 Then
+			MsgBox("Other command executing." & vbCrLf & "AF930 is busy.", MsgBoxStyle.Critical, "AF930 ERROR")
+			Exit Sub
+		End If
+		' formFile.SaveLicence reads the list again before writing it.
+		command_mode = -1
+		File_ACT = "SaveLicence"
+		File = New formFile
+		File.ShowDialog()
+		command_mode = 0
+	End Sub
+
+	''' <summary>
+	''' Only the file's presence is checked; the device judges its contents.
+	''' </summary>
+	Private Function AddLicence_FileCheck(ByVal path As String) As Boolean
+		If IO.File.Exists(path) Then Return True
+		If command_mode > 0 Then
+			command_err = "100:File not found."
+		Else
+			MsgBox("100:File not found.", MsgBoxStyle.Critical, "Add License")
+		End If
+		Return False
+	End Function
+
+	Private Sub cm_format_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cm_format.Click
+		If command_mode <> 0 Then
+			MsgBox("Other command executing." & vbCrLf & "AF930 is busy.", MsgBoxStyle.Critical, "AF930 ERROR")
+		ElseIf iEDIT <> 0 Then
+			MsgBox("Parameters are not set into AF930." & vbCrLf & "Push the ""OK""Button or ""Cancel""Button.", MsgBoxStyle.Question, "Parameter set")
+		ElseIf MsgBox("SD card Format ?", MsgBoxStyle.Question Or MsgBoxStyle.OkCancel, "SD card Format") = MsgBoxResult.Ok Then
+			command_mode = -1
+			' Manual format (mode2 0) sends "UFC 0"; CM_Format_Cmd checks the link again and
+			' clears command_mode.
+			CM_Format_Cmd(0, 0)
+		End If
+	End Sub
+
+	''' <summary>
+	''' air Time Setting and SystemTime share formTime; SystemTime picks UCA1 or UCA2.
+	''' </summary>
+	Private Sub cmdTime_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdTime.Click, cmdSystemTime.Click
+		If command_mode <> 0 Then
+			MsgBox("Other command executing." & vbCrLf & "AF930 is busy.", MsgBoxStyle.Critical, "AF930 ERROR")
+		ElseIf iEDIT <> 0 Then
+			MsgBox("Parameters are not set into AF930." & vbCrLf & "Push the ""OK""Button or ""Cancel""Button.", MsgBoxStyle.Question, "Parameter set")
+		Else
+			command_mode = -1
+			SystemTime = eventSender Is cmdSystemTime
+			frmTime = New formTime
+			frmTime.ShowDialog()
+			command_mode = 0
+		End If
+	End Sub
+
+	Private Sub cmdLogSetting_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdLogSetting.Click
+		If command_mode <> 0 Then
+			MsgBox("Other command executing." & vbCrLf & "AF930 is busy.", MsgBoxStyle.Critical, "AF930 ERROR")
+			Exit Sub
+		End If
+		command_mode = -1
+		frmLogSetting = New formLogSetting
+		frmLogSetting.ShowDialog()
+		command_mode = 0
+	End Sub
 End Class

@@ -488,6 +488,34 @@ Partial Friend Class formRemote
 
     End Sub
 
+    ' Command13(0) purges one file of the current module, Command13(1) all of them ("UF7").
+    Private Sub Command13_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command13.Click
+        If Command13.GetIndex(eventSender) = 0 Then
+            file_purge_Click(eventSender, eventArgs)
+        Else
+            All_Delete_Click()
+        End If
+    End Sub
+
+    ' Command14(0..5): YIM folder select, create, delete, copy, download (B7), upload (B8), in the
+    ' order folder_disp enables them.
+    Private Sub Command14_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command14.Click
+        Select Case Command14.GetIndex(eventSender)
+            Case 0
+                M_exchange_Click(eventSender, eventArgs)
+            Case 1
+                M_create_Click(eventSender, eventArgs)
+            Case 2
+                M_delete_Click(eventSender, eventArgs)
+            Case 3
+                M_copy_Click(eventSender, eventArgs)
+            Case 4
+                Load_YIM_Button()
+            Case 5
+                Save_YIM_Button()
+        End Select
+    End Sub
+
     Private Sub M_list_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles M_list.SelectedIndexChanged
 
         ' The tooltip shows the full text of the selected entry.
@@ -739,5 +767,87 @@ Partial Friend Class formRemote
 
     End Sub
 
+
+    Private Sub Command4_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command4.Click
+        File_Dialog_Show("FUNC 43", False)
+    End Sub
+
+    Private Sub Command5_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command5.Click
+        File_Dialog_Show("FUNC 44", True)
+    End Sub
+
+    Private Sub Command6_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command6.Click
+        File_Dialog_Show("FUNC 45", False)
+    End Sub
+
+    Private Sub Command10_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command10.Click
+        File_Dialog_Show("FUNC 4B", False)
+    End Sub
+
+    Private Sub cmdSaveLog_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSaveLog.Click
+        File_Dialog_Show("FUNC CA4", True)
+    End Sub
+
+    Private Sub cmdSaveAllLog_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSaveAllLog.Click
+        File_Dialog_Show("SAVE ALL LOG", True)
+    End Sub
+
+    Private Sub cmdPurgeLog_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdPurgeLog.Click
+        Dim iANS As Integer
+
+        If command_mode <> 0 Then
+            iANS = MsgBox("Other command executing." & vbCrLf & "AF930 is busy.", MsgBoxStyle.Critical, "AF930 ERROR")
+            Exit Sub
+        End If
+        command_mode = -1
+        frmPurgeLogFile = New formPurgeLogFile
+        frmPurgeLogFile.ShowDialog()
+        command_mode = 0
+    End Sub
+
+    Private Sub cmdPurgeAllLog_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdPurgeAllLog.Click
+        Dim iANS As Integer
+
+        If command_mode <> 0 Then
+            iANS = MsgBox("Other command executing." & vbCrLf & "AF930 is busy.", MsgBoxStyle.Critical, "AF930 ERROR")
+            Exit Sub
+        End If
+        iANS = MsgBox("Log File All Purge ?", MsgBoxStyle.Question + MsgBoxStyle.OkCancel + MsgBoxStyle.Critical, "Purge All Log Files")
+        If iANS = MsgBoxResult.Cancel Then Exit Sub
+        Me.Cursor = Cursors.WaitCursor
+        command_mode = -1
+        Call Key_onoff(0)
+        FCA6_Exec()
+        Call Key_onoff(1)
+        command_mode = 0
+        Me.Cursor = Cursors.Default
+    End Sub
+
+    ' Opens formFile, or formAF200File when toPC (saves to the PC), for the job File_ACT names,
+    ' as FUNC_41_Click does.
+    Private Sub File_Dialog_Show(ByVal act As String, ByVal toPC As Boolean)
+        Dim iANS As Integer
+
+        If command_mode <> 0 Then
+            iANS = MsgBox("Other command executing." & vbCrLf & "AF930 is busy.", MsgBoxStyle.Critical, "AF930 ERROR")
+            Exit Sub
+        End If
+
+        If iEDIT = 0 Then
+            command_mode = -1
+            File_ACT = act
+            If toPC Then
+                AF200File = New formAF200File
+                AF200File.ShowDialog()
+            Else
+                File = New formFile
+                File.ShowDialog()
+            End If
+            command_mode = 0
+        Else
+            iANS = MsgBox("Parameters are not set into AF930." & vbCrLf & "Push the ""OK""Button or ""Cancel""Button.", MsgBoxStyle.Question, "Parameter set")
+        End If
+
+    End Sub
 
 End Class

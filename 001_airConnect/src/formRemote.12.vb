@@ -352,6 +352,30 @@ Partial Friend Class formRemote
 		ANSWER = MsgBox("Parameters are not set into AF930." & vbNewLine & "Push the ""OK""Button or ""Cancel""Button.", 32, "Parameter set")
 	End Sub
 	
+	Private Sub blank_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles blank.Click
+		Dim ANSWER As Short
+		If command_mode <> 0 Then
+			ANSWER = MsgBox("Other command executing." & vbNewLine & "AF930 is busy.", 16, "AF930 ERROR")
+			Exit Sub
+		End If
+		
+		If iEDIT = 0 Then
+			command_mode = -1
+			ANSWER = MsgBox("BLANK ?", 33, "Target Action")
+			If ANSWER = 1 Then
+				Me.Cursor = Cursors.WaitCursor
+				Dev_mode = 5
+				DEV_FUNC = New formDEV_FUNC
+				DEV_FUNC.ShowDialog()
+				Me.Cursor = Cursors.Default
+			End If
+			command_mode = 0
+			Exit Sub
+		End If
+		
+		ANSWER = MsgBox("Parameters are not set into AF930." & vbNewLine & "Push the ""OK""Button or ""Cancel""Button.", 32, "Parameter set")
+	End Sub
+	
 	Public Function Reset_ESC2() As Short
 		Dim responce As String
 		

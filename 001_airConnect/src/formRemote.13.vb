@@ -312,7 +312,7 @@ Err_SUB:
 		P_Moji1K.Moto1K = ""
 		For cnt = 0 To 31
 			' Entries are not padded. Each one adds at most 64 characters, up to 2048 in total.
-			wStr = Strings.Left(M_Para66(cnt), 64)
+			wStr = Strings.Left(M_Para66.Para66(cnt), 64)
 			wStr2 = wStr2 & wStr
 		Next cnt
 		P_Moji1K.Moto1K = wStr2

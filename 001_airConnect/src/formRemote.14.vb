@@ -632,3 +632,16 @@ search_univ_file_Err_Disp:
 		search_univ_file = "800:COMMAND FILE CHECK ERROR"
 	End Function
 End Class
+
+''' <summary>
+''' EVENT_STATUS values of the universal command. 71 and 81 are the ones the socket path hands to
+''' univ_cmd_exec_END, 82 is what remote_class11.univ_cmd2_status waits for, 91 marks
+''' new_univ_cmd_exec. READY is the 255 that other scripted completions set (not derivable here).
+''' </summary>
+Friend Enum EVENT_ECS As Short
+    EVENT_ECS_UniversalCommand = 71
+    EVENT_MACRO_LOAD = 81
+    EVENT_MACRO_LOAD_OK = 82
+    EVENT_ECS_READY2 = 91
+    EVENT_ECS_READY = 255
+End Enum

@@ -332,6 +332,55 @@ ERR12:
         ToolTip1.SetToolTip(C_File_TargetAction, C_File_TargetAction.Text)
     End Sub
 
+    Private Sub C_file_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles C_file.TextChanged
+        ToolTip1.SetToolTip(C_file, C_file.Text)
+    End Sub
+
+    ''' <summary>
+    ''' Nothing in the code says what a click on the module label does; it selects the current
+    ''' module in the SD card tree, as file_save_Click does.
+    ''' </summary>
+    Private Sub C_module_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles C_module.Click
+        If command_mode <> 0 Or C_module.Text = "" Then Exit Sub
+        frmTreeView.SelectedNode = frmTreeView.GetFolderNode(C_module.Text)
+        frmTreeView.TreeView1_NodeMouseClick(Nothing, New TreeNodeMouseClickEventArgs(frmTreeView.SelectedNode, MouseButtons.Left, 1, 0, 0))
+    End Sub
+
+    Private Sub Command1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command1.Click
+        If command_mode <> 0 Then
+            MsgBox("Other command executing." & vbCrLf & "AF930 is busy.", MsgBoxStyle.Critical, "AF930 ERROR")
+            Exit Sub
+        End If
+        command_mode = -1
+        ' A closed dialog is only hidden and its tmrRecv would go on reading the link, so each
+        ' opening gets a new window that is disposed afterwards.
+        KEY10 = New formKEY10
+        KEY10.ShowDialog()
+        KEY10.Dispose()
+        command_mode = 0
+    End Sub
+
+    Private Sub Command7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command7.Click
+        If command_mode <> 0 Then
+            MsgBox("Other command executing." & vbCrLf & "AF930 is busy.", MsgBoxStyle.Critical, "AF930 ERROR")
+            Exit Sub
+        End If
+        command_mode = -1
+        Time_Out_Frm.ShowDialog()
+        command_mode = 0
+    End Sub
+
+    ''' <summary>
+    ''' The universal command window stays open beside the main window; univ_cmd_exec_END hides it.
+    ''' </summary>
+    Private Sub Command11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command11.Click
+        If command_mode <> 0 Then
+            MsgBox("Other command executing." & vbCrLf & "AF930 is busy.", MsgBoxStyle.Critical, "AF930 ERROR")
+            Exit Sub
+        End If
+        univ_cmd.Show()
+    End Sub
+
     Public Sub cmdSetHardVersion_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSetHardVersion.Click
         If command_mode <> 0 Then
             MsgBox("Other command executing." & Chr(13) & Chr(10) & "AF930 is busy.", MsgBoxStyle.OkOnly Or MsgBoxStyle.Critical, "AF930 ERROR")

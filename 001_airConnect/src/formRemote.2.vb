@@ -349,6 +349,26 @@ Partial Friend Class formRemote
 
     End Sub
 
+    ''' <summary>
+    ''' Closes the LAN link when it is connected to ip and handles it as a closed link; False when
+    ''' there is no such link. Touches no control, as remote_class11 calls it off the UI thread.
+    ''' </summary>
+    Public Function comm_break_exec(ByVal ip As String) As Boolean
+        If WinSock1(socket_no).CtlState <> 7 Or WinSock1(socket_no).RemoteHost <> ip Then Return False
+        Sleep(500)
+        WinSock1(socket_no).Close()
+        Winsock1_CloseEvent(WinSock1(socket_no), New WinSockEventArgs())
+        Return True
+    End Function
+
+    Private Sub comm_break_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles comm_break.Click
+        If command_mode <> 0 Then
+            MsgBox("Other command executing." & vbCrLf & "AF930 is busy.", MsgBoxStyle.Critical, "AF930 ERROR")
+        ElseIf comm_break_exec(cmbAddress.Text) = False Then
+            MsgBox("113:Can not Communication Break.", MsgBoxStyle.Critical, "AF930 ERROR")
+        End If
+    End Sub
+
     Private Sub Winsock1_ConnectEvent(ByVal eventSender As System.Object, ByVal eventArgs As WinSockEventArgs)
         Dim wsk As WinSock = CType(eventSender, WinSock)
         Dim Index As Short = wsk.Index
@@ -567,8 +587,8 @@ SUB_HERR:
             WAIT_DISP.Show()
             returnCode = COMM_TEST_GO()
 
-            ' Only a return of 2 counts as success; anything else takes the error exit.
-            If returnCode <> 2 Then
+            ' Only a return of 1 counts as success; anything else takes the error exit.
+            If returnCode <> 1 Then
                 GoTo ConReqErrExit
             End If
 
@@ -578,7 +598,7 @@ SUB_HERR:
         Else
 
             Select Case Comm_RESET()
-                Case 2
+                Case 0
                     ' If Reset_ESC does not return 1, ether_msg stays ":20" and Comm_Err is left
                     ' unchanged.
                     If Reset_ESC() = 1 Then

@@ -303,7 +303,7 @@ Partial Friend Class formRemote
             Do
                 ' Take the first 64 characters of each of the 18 entries (0 to 17), 1152
                 ' characters in all.
-                pstr = Strings.Left(E_Para66(w_cnt), 64)
+                pstr = Strings.Left(E_Para66.Para66(w_cnt), 64)
                 col = col & pstr
                 w_cnt = w_cnt + 1
             Loop Until w_cnt > 17
@@ -348,7 +348,7 @@ L1:
         ' Build the 2048-character string from the first 64 characters of each of 32 entries
         ' (0 to 31).
         Do
-            pstr = Strings.Left(M_Para66(w_cnt), 64)
+            pstr = Strings.Left(M_Para66.Para66(w_cnt), 64)
             col = col & pstr
             w_cnt = w_cnt + 1
         Loop Until w_cnt > 31
@@ -358,7 +358,7 @@ L1:
         P_Moji1K_2.Moto1K_2 = ""
         w_cnt = 0
         Do
-            pstr = Strings.Left(M_Para66_2(w_cnt), 64)
+            pstr = Strings.Left(M_Para66_2.Para66_2(w_cnt), 64)
             col = col & pstr
             w_cnt = w_cnt + 1
         Loop Until w_cnt > 31
@@ -402,7 +402,7 @@ L1:
         col = ""
         w_cnt = 0
         Do
-            pstr = Strings.Left(E_Para66(w_cnt), 64)
+            pstr = Strings.Left(E_Para66.Para66(w_cnt), 64)
             col = col & pstr
             w_cnt = w_cnt + 1
         Loop Until w_cnt > 17

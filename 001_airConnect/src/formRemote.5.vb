@@ -248,7 +248,7 @@ Partial Friend Class formRemote
                     If command_mode > 0 Then
                         command_err = VB.Left(Dummydata, InStr(Dummydata, "%") - 1)
                     Else
-                        MsgBox(VB.Left(Dummydata, InStr(Dummydata, "%") - 1), MsgBoxStyle.Critical Or MsgBoxStyle.OK, "AF930 ERROR")
+                        MsgBox(VB.Left(Dummydata, InStr(Dummydata, "%") - 1), MsgBoxStyle.Critical Or MsgBoxStyle.OkOnly, "AF930 ERROR")
                     End If
                     Command_Send = Dummydata
                 End If
@@ -303,7 +303,7 @@ Partial Friend Class formRemote
                             If command_mode > 0 Then
                                 command_err = "902:USB Communication Error."
                             Else
-                                rtn = MsgBox("902:USB Communication Error.", MsgBoxStyle.Critical Or MsgBoxStyle.OK, "AF930 ERROR")
+                                rtn = MsgBox("902:USB Communication Error.", MsgBoxStyle.Critical Or MsgBoxStyle.OkOnly, "AF930 ERROR")
                             End If
                             Command_Send = "902:USB Communication Error." & "%"
                             Exit Function
@@ -385,7 +385,7 @@ Partial Friend Class formRemote
                     If command_mode > 0 Then
                         command_err = VB.Left(receive_data_Renamed, InStr(receive_data_Renamed, "%") - 1)
                     Else
-                        rtn = MsgBox(VB.Left(receive_data_Renamed, InStr(receive_data_Renamed, "%") - 1), MsgBoxStyle.Critical Or MsgBoxStyle.OK, "AF930 ERROR")
+                        rtn = MsgBox(VB.Left(receive_data_Renamed, InStr(receive_data_Renamed, "%") - 1), MsgBoxStyle.Critical Or MsgBoxStyle.OkOnly, "AF930 ERROR")
                     End If
                     Call Reset_ESC()
                 End If
@@ -516,7 +516,7 @@ command_send2_exit_ok:
                     If command_mode > 0 Then
                         command_err = VB.Left(Dummydata, InStr(Dummydata, "%") - 1)
                     Else
-                        MsgBox(VB.Left(Dummydata, InStr(Dummydata, "%") - 1), MsgBoxStyle.Critical Or MsgBoxStyle.OK, "AF930 ERROR")
+                        MsgBox(VB.Left(Dummydata, InStr(Dummydata, "%") - 1), MsgBoxStyle.Critical Or MsgBoxStyle.OkOnly, "AF930 ERROR")
                     End If
                     Command_SendA = Dummydata
                 End If
@@ -563,7 +563,7 @@ command_send2_exit_ok:
                             If command_mode > 0 Then
                                 command_err = "902:USB Communication Error."
                             Else
-                                rtn = MsgBox("902:USB Communication Error.", MsgBoxStyle.Critical Or MsgBoxStyle.OK, "AF930 ERROR")
+                                rtn = MsgBox("902:USB Communication Error.", MsgBoxStyle.Critical Or MsgBoxStyle.OkOnly, "AF930 ERROR")
                             End If
                             Command_SendA = "902:USB Communication Error." & "%"
                             Exit Function
@@ -630,7 +630,7 @@ command_send2_exit_ok:
                     If command_mode > 0 Then
                         command_err = VB.Left(receive_data_Renamed, InStr(receive_data_Renamed, "%") - 1)
                     Else
-                        rtn = MsgBox(VB.Left(receive_data_Renamed, InStr(receive_data_Renamed, "%") - 1), MsgBoxStyle.Critical Or MsgBoxStyle.OK, "AF930 ERROR")
+                        rtn = MsgBox(VB.Left(receive_data_Renamed, InStr(receive_data_Renamed, "%") - 1), MsgBoxStyle.Critical Or MsgBoxStyle.OkOnly, "AF930 ERROR")
                     End If
                     Call Reset_ESC()
                 End If

@@ -661,4 +661,31 @@ Partial Friend Class formRemote
 
     End Function
 
+    ''' <summary>
+    ''' Communication Check button (tab 0 and form). A failed check locks the tabs and listens for
+    ''' the device, as the failure path of Remote_Load does.
+    ''' </summary>
+    Public Sub Comm_Test_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Comm_Test.Click, Command8.Click
+        Dim a As Integer
+
+        If command_mode <> 0 Then
+            MsgBox("Other command executing." & vbCrLf & "AF930 is busy.", MsgBoxStyle.Critical, "AF930 ERROR")
+            Exit Sub
+        End If
+        command_mode = -1
+        Key_onoff(0)
+        If COMM_TEST_GO() = 2 Then
+            Comm_Err = 1
+            Ope_Lock()
+            For a = 1 To 4
+                SSTab1.TabPages(a).Enabled = False
+            Next
+            SSTab1.SelectedIndex = 0
+            Etr2StartFlag = False
+            Winsock2_Listen(winsock2_num)
+        End If
+        Key_onoff(1)
+        command_mode = 0
+    End Sub
+
 End Class

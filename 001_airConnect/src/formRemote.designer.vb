@@ -1,7 +1,7 @@
 Partial Class formRemote
     Inherits System.Windows.Forms.Form
 
-    Dim WinSock1(1) As WinSock
+    Public WinSock1(1) As WinSock
     Dim sFormat(5) As String
     Dim cFormat(5) As String
     Dim sUART_Baud(20) As String

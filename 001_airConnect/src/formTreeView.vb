@@ -958,5 +958,30 @@ Friend Class formTreeView
         Return (maxnum)
     End Function
 
+    ''' <summary>
+    ''' display_type (remote_class11): shows the window in its normal size (flg True) or hides it,
+    ''' as an automation start leaves it.
+    ''' </summary>
+    Public Sub disp_type(ByVal flg As Boolean)
+        If flg Then Me.WindowState = FormWindowState.Normal
+        Me.Visible = flg
+    End Sub
 
+End Class
+
+''' <summary>
+''' Revision is a file node: formFUNC123 then deletes the file under the node's parent.
+''' </summary>
+Friend Enum NodeType
+    Revision = formTreeView.tvNODE_FILE
+End Enum
+
+''' <summary>
+''' Orders tree nodes by their text, as the sorted lists of formRemote do.
+''' </summary>
+Friend Class NodeSorter
+    Implements IComparer
+    Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
+        Return String.Compare(CType(x, TreeNode).Text, CType(y, TreeNode).Text)
+    End Function
 End Class

@@ -123,8 +123,8 @@ Public Class frmMemoryConfiguration
 						If intIndex = 0 Then
 							' Group 0 must start either at the flash first address or at that
 							' address plus the offset in the first eight characters of
-							' M_ParaChr(0).
-							If CULng("&H" & G_STS(intIndex).Text) <> CULng("&H" & VB.Left(M_ParaChr(intIndex), 8)) + CULng("&H" & F_D6_F.Text) Then
+							' M_ParaChr.s_erase_block(0).
+							If CULng("&H" & G_STS(intIndex).Text) <> CULng("&H" & VB.Left(M_ParaChr.s_erase_block(intIndex), 8)) + CULng("&H" & F_D6_F.Text) Then
 								If CULng("&H" & G_STS(intIndex).Text) <> CULng("&H" & F_D6_F.Text) Then
 									shtResult = 5
 									strItem = "ROM Block Address"
@@ -136,8 +136,8 @@ Public Class frmMemoryConfiguration
 								' Start addresses must strictly increase from one group to the
 								' next.
 								If CULng("&H" & G_STS(intIndex).Text) > CULng("&H" & G_STS(intIndex - 1).Text) Then
-									If CULng("&H" & G_STS(intIndex).Text) = CULng("&H" & VB.Left(M_ParaChr(intIndex), 8)) + CULng("&H" & F_D6_F.Text) Then
-										If CULng("&H" & VB.Left(M_ParaChr(intIndex), 8)) + CULng("&H" & F_D6_F.Text) > CULng("&H" & F_D6_S.Text) Then
+									If CULng("&H" & G_STS(intIndex).Text) = CULng("&H" & VB.Left(M_ParaChr.s_erase_block(intIndex), 8)) + CULng("&H" & F_D6_F.Text) Then
+										If CULng("&H" & VB.Left(M_ParaChr.s_erase_block(intIndex), 8)) + CULng("&H" & F_D6_F.Text) > CULng("&H" & F_D6_S.Text) Then
 											shtResult = 5
 											strItem = "ROM Block Address"
 											Exit For
@@ -221,6 +221,58 @@ Public Class frmMemoryConfiguration
 		End If
 		Return shtResult
 	End Function
+
+	''' <summary>
+	''' Parameters to window. Flash first and last are absolute; the buffer area, the ROM block
+	''' starts (s_erase_block: 8 hex offset + 8 hex size) and the RAM disk start are offsets from
+	''' flash first, as Para_Get and the checks above read them. A zero block size is an unused
+	''' group.
+	''' </summary>
+	Public Sub CRTset_MemoryConfiguration()
+		On Error Resume Next
+		Dim i As Integer
+		Dim buf As ULong = CULng("&H" & M_ParaChr.s_mcu_first)
+
+		F_D6_F.Text = M_ParaChr.s_mcu_first
+		F_D6_S.Text = M_ParaChr.s_mcu_last
+		F_F5_F.Text = VB.Right("00000000" & Hex(CULng("&H" & M_ParaChr.s_out_first) + buf), 8)
+		F_F5_L.Text = VB.Right("00000000" & Hex(CULng("&H" & M_ParaChr.s_out_last) + buf), 8)
+		For i = 0 To 13
+			G_STS(i).Text = ""
+			G_BSZ(i).Text = ""
+			If CULng("&H" & Mid(M_ParaChr.s_erase_block(i), 9, 8)) <> 0 Then
+				G_STS(i).Text = VB.Right("00000000" & Hex(CULng("&H" & VB.Left(M_ParaChr.s_erase_block(i), 8)) + buf), 8)
+				G_BSZ(i).Text = Mid(M_ParaChr.s_erase_block(i), 9, 8)
+			End If
+		Next
+		Ram_disk_faddr.Text = VB.Right("00000000" & Hex(CULng("&H" & M_ParaChr_2.s_ram_disk_first) + buf), 8)
+		Ram_disk_size.Text = M_ParaChr_2.s_ram_disk_size
+		strD6FirstNow = F_D6_F.Text
+		strD6LastNow = F_D6_S.Text
+	End Sub
+
+	''' <summary>
+	''' Window to parameters, the reverse of CRTset_MemoryConfiguration; runs after
+	''' CHK_MemoryConfigurationWindowData has passed.
+	''' </summary>
+	Public Sub SetMemoryConfigurationWindowDataToParameter()
+		Dim i As Integer
+		Dim buf As ULong = CULng("&H" & F_D6_F.Text)
+
+		M_ParaChr.s_mcu_first = F_D6_F.Text
+		M_ParaChr.s_mcu_last = F_D6_S.Text
+		M_ParaChr.s_out_first = VB.Right("00000000" & Hex(CULng("&H" & F_F5_F.Text) - buf), 8)
+		M_ParaChr.s_out_last = VB.Right("00000000" & Hex(CULng("&H" & F_F5_L.Text) - buf), 8)
+		For i = 0 To 13
+			If G_STS(i).Text = "" Then
+				M_ParaChr.s_erase_block(i) = "0000000000000000"
+			Else
+				M_ParaChr.s_erase_block(i) = VB.Right("00000000" & Hex(CULng("&H" & G_STS(i).Text) - buf), 8) & G_BSZ(i).Text
+			End If
+		Next
+		M_ParaChr_2.s_ram_disk_first = VB.Right("00000000" & Hex(CULng("&H" & Ram_disk_faddr.Text) - buf), 8)
+		M_ParaChr_2.s_ram_disk_size = Ram_disk_size.Text
+	End Sub
 
 	Private Sub frmMemoryConfiguration_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 		CRTset_MemoryConfiguration()

@@ -76,7 +76,7 @@ Public Class frmSerialSet
 
         On Error GoTo SetSerial_Err
 
-        If Remote.Reset_ESC() <> True Then
+        If Remote.Reset_ESC() <> 1 Then
             If command_mode > 0 Then
                 command_err = tout_err_msg
             Else
@@ -89,7 +89,7 @@ Public Class frmSerialSet
 
         ' Sent in two stages, the command first and then the serial via Command_Send4; any nonzero
         ' Command_Send2A result aborts before the serial is sent.
-        sendbuf = strCommand & Chr(CR) & "U" & Chr(CR)
+        sendbuf = strCommand & CR & "U" & CR
         Ret_State = Remote.Command_Send2A(sendbuf)
         If Ret_State <> 0 Then
             If command_mode > 0 Then

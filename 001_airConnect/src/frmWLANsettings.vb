@@ -1059,7 +1059,7 @@ SessionTimeoutError:
 
                     ' WriteAllText replaces any existing file; OverwritePrompt above asks the user
                     ' first.
-                    File.WriteAllText(dlgFileSave.FileName, strBuffer.ToString)
+                    IO.File.WriteAllText(dlgFileSave.FileName, strBuffer.ToString)
                     ' The folder is remembered only after the write succeeded.
                     SaveSetting("airConnect", "Dir", "WLAN_SaveToIni_file", Path.GetDirectoryName(dlgFileSave.FileName))
 

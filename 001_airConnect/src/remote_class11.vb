@@ -43,6 +43,8 @@
     Delegate Function COM_frmWlan_SetWlanSetting(ByVal strSetting As String) As Boolean
     Delegate Function COM_frmWlan_checkWlanSettingString(ByVal strSetting As String) As Boolean
     Delegate Function COM_File_FuncCB7(ByVal strFilePath As String) As Boolean
+    ' Wraps the Sub() lambdas that Remote.Invoke runs on the remote-control window's thread.
+    Delegate Sub FBBCode()
 #End Region
 
 #Region " COM Register "
@@ -1306,4 +1308,637 @@
 
 #End Region
 
+#Region "COM Functions"
+    '*****************************************************************************
+    ' The members below follow the patterns above through com_exec (the call waits for the end)
+    ' and com_start (START_: the socket completion ends the command later).
+    '*****************************************************************************
+
+    ''' <summary>
+    ''' Busy check, command_mode = mode and command_str = str, then body on the remote-control
+    ''' window's thread; the slot is freed afterwards and success is an empty command_err. Invoke
+    ''' writes ByRef results of body back into args.
+    ''' </summary>
+    Private Function com_exec(ByVal mode As Short, ByVal str As String, ByVal body As [Delegate], ByVal ParamArray args() As Object) As Boolean
+        If command_mode <> 0 Then
+            command_err = "Busy"
+            Return False
+        End If
+        command_mode = mode : command_err = ""
+        command_str = str
+
+        If Remote.Comm_Err = 0 Then
+            Remote.Invoke(body, args)
+        Else
+            command_err = "110:Can not Connected to AF930. 01"
+        End If
+
+        SI_exec_flg = False
+        command_mode = 0
+        Return (command_err = "")
+    End Function
+
+    ''' <summary>
+    ''' START_ form of com_exec, LAN only. On success command_mode stays set until the form's end
+    ''' routine, run from the socket's data event, frees it and sets EVENT_STATUS for END_status
+    ''' (12 for target actions, else 255). A failure, or a routine that ended without starting
+    ''' (EVENT_STATUS still 0), frees the slot here and sets 255.
+    ''' </summary>
+    Private Function com_start(ByVal mode As Short, ByVal str As String, ByVal body As FBBCode) As Boolean
+        If command_mode <> 0 Then
+            command_err = "Busy"
+            Return False
+        End If
+        command_mode = mode : command_err = ""
+        command_str = str
+        EVENT_STATUS = 0
+
+        If COM_MODE <> COM_STAT.func_start_proc Then
+            command_err = "900:This function is not support."
+        ElseIf Remote.Comm_Err = 0 Then
+            Remote.Invoke(body)
+        Else
+            command_err = "110:Can not Connected to AF930. 01"
+        End If
+
+        If command_err <> "" Or EVENT_STATUS = 0 Then
+            SI_exec_flg = False
+            command_mode = 0
+            EVENT_STATUS = 255
+        End If
+        Return (command_err = "")
+    End Function
+
+    ''' <summary>
+    ''' A formFile job run the way formFile.Batch_Download_EXECUTE runs its steps: a new formFile
+    ''' that is never shown, File_Load, then File_RW_Click, which takes the path from command_str.
+    ''' si sets SI_exec_flg (True = control area).
+    ''' </summary>
+    Private Function file_job(ByVal act As String, Optional ByVal si As Boolean = False) As FBBCode
+        Return New FBBCode(Sub()
+                               SI_exec_flg = si
+                               File_ACT = act
+                               File = New formFile
+                               File.File_Load(Nothing, New EventArgs())
+                               File.File_RW_Click(Nothing, New EventArgs())
+                           End Sub)
+    End Function
+
+    ''' <summary>
+    ''' The same for a formAF200File job (saves to the PC).
+    ''' </summary>
+    Private Function af200_job(ByVal act As String, Optional ByVal si As Boolean = False) As FBBCode
+        Return New FBBCode(Sub()
+                               SI_exec_flg = si
+                               File_ACT = act
+                               AF200File = New formAF200File
+                               AF200File.AF200File_Load(Nothing, New EventArgs())
+                               AF200File.File_RW_Click(Nothing, New EventArgs())
+                           End Sub)
+    End Function
+
+    ''' <summary>
+    ''' Load (UF1) or purge (UF3) of one file of the current module through formD_File.
+    ''' </summary>
+    Private Function d_file_job(ByVal purge As Boolean) As FBBCode
+        Return New FBBCode(Sub()
+                               D_File = New formD_File
+                               If purge Then
+                                   D_File.D_Purge_Click(Nothing, New EventArgs())
+                               Else
+                                   D_File.D_Load_Click(Nothing, New EventArgs())
+                               End If
+                           End Sub)
+    End Function
+
+    ''' <summary>
+    ''' Target action dev (Dev_mode 1 E.P.R, 2 COPY, 3 ERASE, 4 READ, 5 BLANK, 6 PROGRAM) through
+    ''' formDEV_FUNC, not shown. Command modes 30 to 35 wait for the end; other modes leave it to
+    ''' Dev_End on the LAN data event.
+    ''' </summary>
+    Private Function dev_job(ByVal dev As Short) As FBBCode
+        Return New FBBCode(Sub()
+                               Remote.Dev_mode = dev
+                               DEV_FUNC = New formDEV_FUNC
+                               DEV_FUNC.DEV_FUNC_Shown(Nothing, New EventArgs())
+                           End Sub)
+    End Function
+
+    '*****************************************************************************
+    ' Link and display
+    '*****************************************************************************
+    ''' <summary>
+    ''' Sets the link of the Host Interface Configuration tab and runs the communication check,
+    ''' the call that connects in automation. The code names no com_type values: "LAN" (or
+    ''' "ETHERNET", module constant 1) and "USB" (3) are read here; com_port is the LAN port,
+    ''' shown in hex as the Port box holds it.
+    ''' </summary>
+    Function com_check(ByVal com_type As String, ByVal com_port As Integer, ByVal com_address As String) As Boolean
+        If command_mode <> 0 Then
+            com_check = False : command_err = "Busy" : Exit Function
+        End If
+        command_mode = ScriptCmd.com_check : command_err = ""
+
+        Select Case UCase(com_type)
+            Case "LAN", "ETHERNET"
+                Remote.Invoke(New FBBCode(Sub()
+                                              Remote.CommIF2.Checked = True
+                                              Remote.cmbAddress.Text = com_address
+                                              Remote.Port.Text = Right("0000" & Hex(com_port), 4)
+                                          End Sub))
+            Case "USB"
+                Remote.Invoke(New FBBCode(Sub() Remote.CommIF3.Checked = True))
+            Case Else
+                command_err = "900:This function is not support."
+        End Select
+
+        If command_err = "" Then
+            Remote.Invoke(New COM_Set_Remote_Cursor(Sub(c As Cursor) Remote.Cursor = c), Cursors.WaitCursor)
+            Remote.Invoke(New COM_Key_onoff(AddressOf Remote.Key_onoff), CShort(0))
+            ' COMM_TEST_GO returns 1 when connected and reports its failures in command_err. A
+            ' failure leaves the link marked broken, so other calls answer 110.
+            If Remote.Invoke(New COM_COMM_TEST_GO(AddressOf Remote.COMM_TEST_GO)) <> 1 Then
+                Remote.Comm_Err = 1
+                If command_err = "" Then command_err = "110:Can not Connected to AF930. 00"
+            End If
+            Remote.Invoke(New COM_Key_onoff(AddressOf Remote.Key_onoff), CShort(1))
+            Remote.Invoke(New COM_Set_Remote_Cursor(Sub(c As Cursor) Remote.Cursor = c), Cursors.Default)
+        End If
+
+        com_check = (command_err = "")
+        command_mode = 0
+    End Function
+
+    ''' <summary>
+    ''' Shows (data non-zero) or hides (0) the main and SD card windows, which an automation start
+    ''' hides; command_disp and Display_Flag follow, so the forms also keep their displays up to
+    ''' date during commands. The code names no data values.
+    ''' </summary>
+    Function display_type(ByVal data As String) As Boolean
+        If command_mode <> 0 Then
+            display_type = False : command_err = "Busy" : Exit Function
+        End If
+        command_mode = ScriptCmd.display_type : command_err = ""
+
+        command_disp = (Val(data) <> 0)
+        Display_Flag = command_disp
+        Remote.Invoke(New COM_frmTreeView_disp_type(AddressOf frmTreeView.disp_type), command_disp)
+        Remote.Invoke(New COM_frmRemote_disp_type(AddressOf Remote.disp_type), command_disp)
+
+        display_type = True
+        command_mode = 0
+    End Function
+
+    Function check_ysm() As Boolean
+        check_ysm = com_exec(ScriptCmd.check_ysm, "", New FBBCode(AddressOf Remote.Check_YSM_main))
+    End Function
+
+    Function get_cf_serial(ByRef serial_no As String) As Boolean
+        ' CF_Serial returns "" or the error text and leaves the number in SerialNo.
+        get_cf_serial = com_exec(ScriptCmd.get_cf_serial, "", New FBBCode(Sub() command_err = Remote.CF_Serial()))
+        If get_cf_serial Then serial_no = SerialNo Else serial_no = ""
+    End Function
+
+    Function get_hard_serial(ByRef serial_no As String) As Boolean
+        get_hard_serial = com_exec(ScriptCmd.get_hard_serial, "", New FBBCode(Sub() command_err = Remote.Hard_Serial()))
+        If get_hard_serial Then serial_no = HardSerialNo Else serial_no = ""
+    End Function
+
+    '*****************************************************************************
+    ' Target actions (sum = command_sum, as END_status reports it)
+    '*****************************************************************************
+    Function epr(ByRef sum As Integer) As Boolean
+        epr = com_exec(ScriptCmd.epr, "", dev_job(1))
+        sum = command_sum
+    End Function
+
+    Function START_epr() As Boolean
+        START_epr = com_start(ScriptCmd.START_epr, "", dev_job(1))
+    End Function
+
+    Function copy() As Boolean
+        copy = com_exec(ScriptCmd.copy, "", dev_job(2))
+    End Function
+
+    Function START_copy() As Boolean
+        START_copy = com_start(ScriptCmd.START_copy, "", dev_job(2))
+    End Function
+
+    Function device_erase() As Boolean
+        device_erase = com_exec(ScriptCmd.device_erase, "", dev_job(3))
+    End Function
+
+    Function START_device_erase() As Boolean
+        START_device_erase = com_start(ScriptCmd.START_device_erase, "", dev_job(3))
+    End Function
+
+    Function read(ByRef sum As Integer) As Boolean
+        read = com_exec(ScriptCmd.read, "", dev_job(4))
+        sum = command_sum
+    End Function
+
+    Function START_read() As Boolean
+        START_read = com_start(ScriptCmd.START_read, "", dev_job(4))
+    End Function
+
+    Function blank() As Boolean
+        blank = com_exec(ScriptCmd.blank, "", dev_job(5))
+    End Function
+
+    Function START_blank() As Boolean
+        START_blank = com_start(ScriptCmd.START_blank, "", dev_job(5))
+    End Function
+
+    Function program(ByRef sum As Integer) As Boolean
+        program = com_exec(ScriptCmd.program, "", dev_job(6))
+        sum = command_sum
+    End Function
+
+    Function START_program() As Boolean
+        START_program = com_start(ScriptCmd.START_program, "", dev_job(6))
+    End Function
+
+    Function request_sum(ByRef sum As Integer) As Boolean
+        Dim body As New FBBCode(Sub()
+                                    Check_Sum = New formCheck_Sum
+                                    Check_Sum.Check_Sum_Shown(Nothing, New EventArgs())
+                                End Sub)
+        request_sum = com_exec(ScriptCmd.request_sum, "", body)
+        sum = command_sum
+    End Function
+
+    '*****************************************************************************
+    ' Modules
+    '*****************************************************************************
+    ''' <summary>
+    ''' Starts a module selection on any link; select_status reports its end. Over LAN the
+    ''' selection ends in FUNC123.exec_cmd_end (EVENT_STATUS 31 -> 255), otherwise here.
+    ''' </summary>
+    Function select_module2(ByVal module_name As String) As Boolean
+        If command_mode <> 0 Then
+            select_module2 = False : command_err = "Busy" : Exit Function
+        End If
+        command_mode = ScriptCmd.select_module2 : command_err = ""
+        command_str = UCase(module_name)
+
+        If Remote.Comm_Err <> 0 Then
+            command_err = "110:Can not Connected to AF930. 01"
+        ElseIf module_name = "" Then
+            command_err = "201:Module not found."
+        Else
+            If Display_Flag = True Then Para_Rcv_Flag = False
+            SI_exec_flg = True
+            Remote.Invoke(New COM_Set_FUNC123_filename_Text(Sub(s As String) FUNC123.filename.Text = s), command_str)
+            Remote.Invoke(New COM_Set_FUNC123_MODE_Text(Sub(s As String) FUNC123.MODE.Text = s), "Select")
+            Remote.Invoke(New FBBCode(Sub() FUNC123.FL_OK_Click(Nothing, New EventArgs())))
+            If Display_Flag = True Then Para_Rcv_Flag = True
+        End If
+
+        select_module2 = (command_err = "")
+        If EVENT_STATUS <> 31 Or Not select_module2 Then
+            SI_exec_flg = False
+            command_mode = 0
+            EVENT_STATUS = 255
+        End If
+        Para_Get_Flag = 1
+    End Function
+
+    ''' <summary>
+    ''' Like END_status, for select_module2 and START_select_module: True once the selection has
+    ''' ended, with its error (if any) in data.
+    ''' </summary>
+    Public Function select_status(ByRef data As String) As Boolean
+        data = ""
+        If EVENT_STATUS = ScriptCmd.EOF Then
+            EVENT_STATUS = 0
+            data = command_err
+            select_status = True
+        Else
+            select_status = False
+        End If
+    End Function
+
+    Function YIM_folder_load(ByVal folderpath As String) As Boolean
+        YIM_folder_load = com_exec(ScriptCmd.YIM_folder_load, folderpath, file_job("FUNC B7"))
+    End Function
+
+    Function YIM_folder_save(ByVal foldername As String, ByVal savepath As String) As Boolean
+        ' FB8_Execute takes the device folder from command_str and the PC folder from command_str2.
+        Dim body As New FBBCode(Sub()
+                                    command_str2 = savepath
+                                    af200_job("FUNC B8").Invoke()
+                                End Sub)
+        YIM_folder_save = com_exec(ScriptCmd.YIM_folder_save, UCase(foldername), body)
+    End Function
+
+    Function batch_download(ByVal strfolder As String) As Boolean
+        batch_download = com_exec(ScriptCmd.batch_download, strfolder, file_job("Batch_Download"))
+    End Function
+
+    '*****************************************************************************
+    ' Files of the current module and of the control (DOS) area
+    '*****************************************************************************
+    Function buffer_clear() As Boolean
+        buffer_clear = com_exec(ScriptCmd.buffer_clear, "", New FBBCode(Sub() Remote.FUNC_2_Click(Nothing, New EventArgs())))
+    End Function
+
+    Function START_buffer_clear() As Boolean
+        START_buffer_clear = com_start(ScriptCmd.START_buffer_clear, "", New FBBCode(Sub() Remote.FUNC_2_Click(Nothing, New EventArgs())))
+    End Function
+
+    Function file_load(ByVal data As String) As Boolean
+        file_load = com_exec(ScriptCmd.file_load, UCase(data), d_file_job(False))
+    End Function
+
+    Function file_purge(ByVal data As String) As Boolean
+        file_purge = com_exec(ScriptCmd.file_purge, UCase(data), d_file_job(True))
+    End Function
+
+    Function START_file_purge(ByVal data As String) As Boolean
+        START_file_purge = com_start(ScriptCmd.START_file_purge, UCase(data), d_file_job(True))
+    End Function
+
+    ''' <summary>
+    ''' Makes a file of the current module the current file: the "UF6" step of
+    ''' formFile.FUNC41_EXECUTE without the download.
+    ''' </summary>
+    Function file_select(ByVal data As String) As Boolean
+        Dim body As New FBBCode(Sub()
+                                    Dim res As String = ""
+                                    If command_str = "" Then
+                                        command_err = "100:File not found."
+                                        Exit Sub
+                                    End If
+                                    If Remote.Reset_ESC() = 1 Then res = Remote.Command_Send("UF6" & command_str & vbCr & "U" & vbCr)
+                                    If res = "[C]" Or res = "[D]" Then
+                                        Remote.C_file.Text = command_str
+                                        Remote.ToolTip1.SetToolTip(Remote.C_file, command_str)
+                                        Remote.C_File_TargetAction.Text = command_str
+                                        Remote.ToolTip1.SetToolTip(Remote.C_File_TargetAction, command_str)
+                                        M_ParaChr_2.s_current_file2 = Remote.MojiToByte(command_str, 520)
+                                    ElseIf command_err = "" Then
+                                        If tout_err_msg = "" Then tout_err_msg = "111:AF930 Time Out 01"
+                                        command_err = tout_err_msg
+                                    End If
+                                End Sub)
+        file_select = com_exec(ScriptCmd.file_select, UCase(data), body)
+    End Function
+
+    Function file_all_purge() As Boolean
+        file_all_purge = com_exec(ScriptCmd.file_all_purge, "", New FBBCode(AddressOf Remote.All_Delete_Click))
+    End Function
+
+    Function ctrl_file_all_purge() As Boolean
+        ctrl_file_all_purge = com_exec(ScriptCmd.ctrl_file_all_purge, "", New FBBCode(Sub() Remote.R_all_del_Click(Nothing, New EventArgs())))
+    End Function
+
+    Function file_download(ByVal data As String) As Boolean
+        file_download = com_exec(ScriptCmd.file_download, data, file_job("FUNC 41"))
+    End Function
+
+    Function START_file_download(ByVal data As String) As Boolean
+        START_file_download = com_start(ScriptCmd.START_file_download, data, file_job("FUNC 41"))
+    End Function
+
+    Function file_upload(ByVal data As String) As Boolean
+        file_upload = com_exec(ScriptCmd.file_upload, data, file_job("FUNC 42"))
+    End Function
+
+    Function dosfile_download(ByVal data As String) As Boolean
+        dosfile_download = com_exec(ScriptCmd.dosfile_download, data, file_job("FUNC 43"))
+    End Function
+
+    Function START_dosfile_download(ByVal data As String) As Boolean
+        START_dosfile_download = com_start(ScriptCmd.START_dosfile_download, data, file_job("FUNC 43"))
+    End Function
+
+    Function ctrl_dosfile_download(ByVal data As String) As Boolean
+        ctrl_dosfile_download = com_exec(ScriptCmd.ctrl_dosfile_download, data, file_job("FUNC 43", True))
+    End Function
+
+    Function START_ctrl_dosfile_download(ByVal data As String) As Boolean
+        START_ctrl_dosfile_download = com_start(ScriptCmd.START_ctrl_dosfile_download, data, file_job("FUNC 43", True))
+    End Function
+
+    Function dosfile_upload(ByVal data As String) As Boolean
+        dosfile_upload = com_exec(ScriptCmd.dosfile_upload, data, af200_job("FUNC 44"))
+    End Function
+
+    Function ctrl_dosfile_upload(ByVal data As String) As Boolean
+        ctrl_dosfile_upload = com_exec(ScriptCmd.ctrl_dosfile_upload, data, af200_job("FUNC 44", True))
+    End Function
+
+    Function control_module_download(ByVal data As String) As Boolean
+        control_module_download = com_exec(ScriptCmd.control_module_download, data, file_job("FUNC 45"))
+    End Function
+
+    Function parameter_download(ByVal data As String) As Boolean
+        parameter_download = com_exec(ScriptCmd.parameter_download, data, file_job("FUNC 61"))
+    End Function
+
+    Function parameter_upload(ByVal data As String) As Boolean
+        parameter_upload = com_exec(ScriptCmd.parameter_upload, data, file_job("FUNC 62"))
+    End Function
+
+    '*****************************************************************************
+    ' Settings and logs
+    '*****************************************************************************
+    ''' <summary>
+    ''' Sets the writer (programmer) time, "UCA2". The code names no input format; the one
+    ''' Set_Time sends, "yyyy/mm/dd hh:mm" (seconds optional, always sent as 00), is read.
+    ''' </summary>
+    Function set_programmer_time(ByVal programmer_time As String) As Boolean
+        Dim body As New FBBCode(Sub()
+                                    Dim t As Date
+                                    If Date.TryParseExact(command_str, New String() {"yyyy/MM/dd HH:mm", "yyyy/MM/dd HH:mm:ss"}, _
+                                        Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, t) Then
+                                        SystemTime = False
+                                        frmTime.Set_Time(Format(t, "yyyy"), Format(t, "MM"), Format(t, "dd"), Format(t, "HH"), Format(t, "mm"))
+                                    Else
+                                        command_err = "127:Time Set Error"
+                                    End If
+                                End Sub)
+        set_programmer_time = com_exec(ScriptCmd.set_programmer_time, programmer_time, body)
+    End Function
+
+    Function set_log_parameter(ByVal lngdata As Integer) As Boolean
+        ' Mode 1 writes lngdata (0 to 2) as the action-log setting, "UCA0".
+        set_log_parameter = com_exec(ScriptCmd.set_log_parameter, "", New COM_frmLogSetting_FCA0_Exec(AddressOf frmLogSetting.FCA0_Exec), CShort(1), lngdata)
+    End Function
+
+    Function logfile_upload(ByVal filepath As String) As Boolean
+        logfile_upload = com_exec(ScriptCmd.logfile_upload, filepath, af200_job("FUNC CA4"))
+    End Function
+
+    Function logfile_allupload(ByVal filepath As String) As Boolean
+        logfile_allupload = com_exec(ScriptCmd.logfile_allupload, filepath, af200_job("SAVE ALL LOG"))
+    End Function
+
+    Function logfile_purge(ByVal logfile As String) As Boolean
+        logfile_purge = com_exec(ScriptCmd.logfile_purge, logfile, New COM_frmPurgeLogFile_FCA5_Exec(AddressOf frmPurgeLogFile.FCA5_Exec), logfile)
+    End Function
+
+    Function logfile_allpurge() As Boolean
+        logfile_allpurge = com_exec(ScriptCmd.logfile_allpurge, "", New FBBCode(AddressOf Remote.FCA6_Exec))
+    End Function
+
+    ''' <summary>
+    ''' Sends the WLAN part ("[WLAN]" to "[END]") of a settings file as the WLAN window saves it,
+    ''' "UCE0".
+    ''' </summary>
+    Function set_wlan_setting(ByVal strfile As String) As Boolean
+        Dim body As New FBBCode(Sub()
+                                    Dim s As String
+                                    If Dir(command_str) = "" Then
+                                        command_err = "100:File not found."
+                                        Exit Sub
+                                    End If
+                                    s = IO.File.ReadAllText(command_str)
+                                    If InStr(s, "[WLAN]") > 0 Then s = Mid(s, InStr(s, "[WLAN]"))
+                                    If frmWLAN.checkWlanSettingString(s) Then
+                                        frmWLAN.SetWlanSetting(s)
+                                    Else
+                                        command_err = "150:WLAN set Error"
+                                    End If
+                                End Sub)
+        set_wlan_setting = com_exec(ScriptCmd.set_wlan_setting, strfile, body)
+    End Function
+
+#End Region
+
 End Class
+
+''' <summary>
+''' command_mode values of the automation calls (command_mode is a Short). Derived: the values the
+''' forms test. Most equal the device FUNC code read as hex (buffer_clear 2 = U2, file_download 65
+''' = &amp;H41, file_purge 243 = &amp;HF3), and a START_ form adds 256 (START_dosfile_download 323,
+''' START_ctrl_dosfile_download 1488). The others cannot be derived and follow the same rule where a
+''' FUNC code exists; they only need to be above 1 (formAF200File tests &gt; 1) and to avoid the
+''' values the forms test.
+''' </summary>
+Friend Enum ScriptCmd As Short
+    ' EVENT_STATUS values END_status reports: 12 after a target action (Dev_End), 255 otherwise.
+    error_display = 12
+    EOF = 255
+
+    ' Derived.
+    buffer_clear = 2                    ' FUNC_2_Click waits for the end
+    START_buffer_clear = 12             ' FUNC_2_Click, ended by FUNC_2_ClickEnd
+    epr = 30                            ' formDEV_FUNC waits for 30 to 35 (order of Dev_mode)
+    copy = 31
+    device_erase = 32
+    read = 33
+    blank = 34
+    program = 35
+    com_check = 40                      ' COMM_TEST_GO, as in Batch_Download_EXECUTE
+    file_download = 65                  ' FUNC 41
+    dosfile_download = 67               ' FUNC 43
+    control_module_download = 69        ' FUNC 45 (Batch_Download_EXECUTE)
+    univ_cmd2 = 82                      ' EVENT_STATUS that univ_cmd2_status waits for
+    parameter_download = 97             ' FUNC 61 (Batch_Download_EXECUTE)
+    parameter_upload = 98               ' FUNC 62 (COMM_TEST_GO)
+    select_module = 176                 ' UB0 (formFUNC123 waits for 176)
+    create_module = 177                 ' UB1
+    delete_module = 178                 ' UB2
+    file_purge = 243                    ' UF3 (formD_File waits for 243)
+    file_all_purge = 247                ' UF7 (All_Delete_Click)
+    ctrl_file_purge = 248               ' UF8
+    ctrl_file_all_purge = 249           ' UF9 (R_all_del_Click)
+    univ_cmd = 255                      ' univ_cmd_exec waits for 255
+    START_dosfile_download = 323        ' File_bin_Send_end
+    ctrl_dosfile_download = 1232        ' FUNC 43 to the control area waits for 1232
+    START_ctrl_dosfile_download = 1488  ' FUNC43_EXECUTE_END
+
+    ' Not derivable: FUNC code read as hex, START_ = base + 256.
+    file_upload = 66                    ' U42
+    dosfile_upload = 68                 ' U44
+    request_sum = 147                   ' U93
+    check_ysm = 152                     ' U98
+    get_hard_serial = 173               ' UAD
+    get_cf_serial = 174                 ' UAE
+    copy_module = 179                   ' UB3
+    YIM_folder_load = 183               ' UB7
+    YIM_folder_save = 184               ' UB8
+    file_load = 241                     ' UF1
+    file_select = 246                   ' UF6
+    control_module_format = 250         ' UFA
+    control_module_format2 = 252        ' UFC
+    START_epr = 286
+    START_copy = 287
+    START_device_erase = 288
+    START_read = 289
+    START_blank = 290
+    START_program = 291
+    START_file_download = 321
+    START_select_module = 432
+    START_file_purge = 499
+    START_univ_cmd = 511
+    ctrl_dosfile_upload = 1235          ' U4D3
+    folder_info = 3072                  ' UC00
+    dos_area_get = 3184                 ' UC70
+    set_log_parameter = 3232            ' UCA0
+    set_programmer_time = 3234          ' UCA2
+    logfile_upload = 3236               ' UCA4
+    logfile_purge = 3237                ' UCA5
+    logfile_allpurge = 3238             ' UCA6
+    set_wlan_setting = 3296             ' UCE0
+
+    ' Not derivable, no FUNC code of their own.
+    set_rs232c_parameter = 1001
+    com_check2 = 1002
+    display_type = 1003
+    get_ver = 1004
+    get_currentyim_info = 1005
+    select_module2 = 1006
+    logfile_allupload = 1007
+    batch_download = 1008
+    folder_select = 1009
+    folder_create = 1010
+    folder_delete = 1011
+    folder_copy = 1012
+    file_fullpath_download = 1013
+    file_fullpath_upload = 1014
+    file_fullpath_purge = 1015
+    ysv_exec = 1016
+    ysv_start_chk = 1017
+    ysv_end_chk = 1018
+    led_disp1 = 1019
+    led_disp2 = 1020
+    program_count = 1021
+End Enum
+
+''' <summary>
+''' The COM_MODE a START_ call needs. Its end arrives as a socket data event, which only the LAN
+''' link (COM_MODE 1) raises.
+''' </summary>
+Friend Enum COM_STAT As Short
+    univ_start_proc = 1
+    module_start_proc = 1
+    func_start_proc = 1
+End Enum
+
+Friend Class UniversalCommand
+    ''' <summary>
+    ''' Univ_Mode of formRemote.univ_cmd_exec: 0 sends "V00" (no options), any other value "V01"
+    ''' with opt1 and opt2.
+    ''' </summary>
+    Friend Enum Mode As Short
+        GPIB_RS232C_SER_ENET = 0
+        START_GPIB_RS232C_SER_ENET = 1
+    End Enum
+End Class
+
+''' <summary>
+''' MODE of Module1.BufferClear, which clears only for 1.
+''' </summary>
+Friend Enum BufferMode As Short
+    FILE = 1
+End Enum
+
+''' <summary>
+''' mode2 of fold_file.CM_Format_Cmd: 0 sends "UFC n", any other value "UFA".
+''' </summary>
+Friend Enum FORMAT_CMD As Short
+    luanch = 0
+    alldelete = 1
+End Enum

@@ -18,13 +18,13 @@ namespace std {
 		}
 	}
 }
-namespace FieldProgramer {
+namespace libProgrammerUSB {
 	internal class DeviceList {
 		public string path;
 		public string serial;
 		public DeviceList(){}
 	}
-	public partial class libProgrammerUSB {
+	public partial class USBComm {
 		private unsafe void* hDevice;
 		private static uint libPRGUSB_BUFFER_SIZE_DEF;
 		private static uint USB_INIT_RESET_TYPE_DEF;
@@ -37,7 +37,7 @@ namespace FieldProgramer {
 		private uint defaultReadSize;
 		private uint nDevices;
 		private DeviceList[] deviceList;
-		public unsafe libProgrammerUSB() {
+		public unsafe USBComm() {
 			// A null conf marks that no configuration has been loaded yet.
 			this.conf = (USB_Configuration*) null;
 			this.defaultReadSize = (uint) 0;
@@ -59,7 +59,7 @@ namespace FieldProgramer {
 		/// Static defaults, set once before any instance exists. 8388608 is 8 * 1024 * 1024, an 8
 		/// MiB buffer, and 1000 is the reset timeout default.
 		/// </summary>
-		static libProgrammerUSB() {
+		static USBComm() {
 			USB_DRV_FUNC = 1u;
 			USB_DRV_VERSION = 131072u;
 			USB_INIT_RESET_TIMEOUT_DEF = 1000u;
