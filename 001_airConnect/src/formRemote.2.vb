@@ -65,10 +65,10 @@ Partial Friend Class formRemote
         SI_reset_flag = GetSetting("airConnect", "Basic", "SI_FLAG", "0")   'SIコマンドによるプリンタリセットのON/OFFステータス読込み
 
         'ツリービューイメージリストの設定
-        ImageList1.Images.Add("open", Image.FromFile(App.DirectoryPath & "\open.ico"))
-        ImageList1.Images.Add("close", Image.FromFile(App.DirectoryPath & "\close.ico"))
-        ImageList1.Images.Add("text", Image.FromFile(App.DirectoryPath & "\text.ico"))
-        ImageList1.Images.Add("impress", Image.FromFile(App.DirectoryPath & "\impress.ico"))
+        ImageList1.Images.Add("open", New Icon(App.DirectoryPath & "\open.ico"))
+        ImageList1.Images.Add("close", New Icon(App.DirectoryPath & "\close.ico"))
+        ImageList1.Images.Add("text", New Icon(App.DirectoryPath & "\text.ico"))
+        ImageList1.Images.Add("impress", New Icon(App.DirectoryPath & "\impress.ico"))
 
         frmTreeView.TreeView1.ImageList = ImageList1
 

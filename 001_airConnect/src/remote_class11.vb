@@ -1341,8 +1341,8 @@
     ''' <summary>
     ''' START_ form of com_exec, LAN only. On success command_mode stays set until the form's end
     ''' routine, run from the socket's data event, frees it and sets EVENT_STATUS for END_status
-    ''' (12 for target actions, else 255). A failure, or a routine that ended without starting
-    ''' (EVENT_STATUS still 0), frees the slot here and sets 255.
+    ''' (12 for target actions, else 255). A failure, or a routine that ended without leaving its
+    ''' wait status (EVENT_STATUS still 0, or already 255), frees the slot here and sets 255.
     ''' </summary>
     Private Function com_start(ByVal mode As Short, ByVal str As String, ByVal body As FBBCode) As Boolean
         If command_mode <> 0 Then
@@ -1361,7 +1361,7 @@
             command_err = "110:Can not Connected to AF930. 01"
         End If
 
-        If command_err <> "" Or EVENT_STATUS = 0 Then
+        If command_err <> "" Or EVENT_STATUS = 0 Or EVENT_STATUS = ScriptCmd.EOF Then
             SI_exec_flg = False
             command_mode = 0
             EVENT_STATUS = 255
