@@ -1544,7 +1544,7 @@ fb8Exit:
         If String.Equals(strFull, strRoot, System.StringComparison.OrdinalIgnoreCase) Then
             Return True
         End If
-        Return strFull.StartsWith(strRoot & "\", System.StringComparison.OrdinalIgnoreCase)
+        Return strFull.StartsWith(strRoot & System.IO.Path.DirectorySeparatorChar, System.StringComparison.OrdinalIgnoreCase)
     End Function
 
     Private Function Get_Header(ByRef strdata As String, ByRef intmode As Short, _

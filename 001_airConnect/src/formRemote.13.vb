@@ -182,7 +182,7 @@ Err_SUB:
 
 		On Error GoTo Err_SUB
 
-		w_file = ""
+		w_file = UCase(Mid(command_str, InStrRev(Replace(command_str, "/", "\"), "\") + 1))
 		wData = IRQ_Data
 		IRQ_Data = ""
 		wCheck = Send(COM_MODE, "@")

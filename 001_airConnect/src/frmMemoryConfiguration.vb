@@ -396,13 +396,13 @@ Public Class frmMemoryConfiguration
 			SetMemoryConfigurationWindowDataToParameter()
 			Remote.Para_Execute()
 			EnableMemoryConfigurationWindowControl(True)
-			Me.Hide()
+			Me.Close()
 		End If
 		EnableMemoryConfigurationWindowControl(True)
 	End Sub
 
 	Private Sub cmdMemoryConfigurationCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdMemoryConfigurationCancel.Click
-		Me.Hide()
+		Me.Close()
 	End Sub
 
 	Private Sub EnableMemoryConfigurationWindowControl(ByVal blnmode As Boolean)

@@ -439,14 +439,16 @@ Partial Friend Class Device
         Return sb.ToString()
     End Function
 
-    Shared Function McuName() As String
-        If Not Cur().Sys.ContainsKey("CM.SYS") Then Return "CM UNDEFINED"
-        Return Path.GetFileNameWithoutExtension(Cur().Sys("CM.SYS").Name).ToUpper()
+    ''' <summary>Name of the current module's definition program (CM.SYS), "" without one.</summary>
+    Shared Function CmName() As String
+        If Not Cur().Sys.ContainsKey("CM.SYS") Then Return ""
+        Dim n As String = Path.GetFileNameWithoutExtension(Cur().Sys("CM.SYS").Name).ToUpper()
+        Return If(n.Length > 20, n.Substring(0, 20), n)
     End Function
 
     Shared Function Block1() As String
-        Dim p As String = Put(P1, 8, HxPad(McuName(), 40))   ' s_mcu
-        p = Put(p, 72, HxPad(HardVersion, 40))               ' s_code
+        Dim p As String = Put(P1, 8, HxPad(If(CmName() = "", "CM UNDEFINED", CmName()), 40))   ' s_mcu
+        p = Put(p, 72, HxPad(CmName(), 40))                   ' s_code
         Return Put(p, 544, HxPad(Cur().CurFile, 28))         ' s_current_file
     End Function
 
@@ -472,11 +474,11 @@ Partial Friend Class Device
         Return sb.Append("/" & tag & " E/").ToString()
     End Function
 
-    ''' <summary>&amp;H1A: &amp;H1A, 8 hex length, then first/last address, e_hard, e_soft, type, code, hard version, module, output range.</summary>
+    ''' <summary>&amp;H1A: &amp;H1A, 8 hex length, then first/last address, e_hard, e_soft, type, code, CM name, module, output range.</summary>
     Private Sub ParaGet()
         Log("1A (parameters)")
         Dim s As String = P1.Substring(240, 16) & HardRev & SoftRev & "P0" &
-            (HardVersion & New String(ChrW(0), 20)).Substring(0, 20) &
+            (CmName() & New String(ChrW(0), 20)).Substring(0, 20) &
             (If(Cur() Is NoModule, "", CurName) & New String(ChrW(0), 32)).Substring(0, 32) & P1.Substring(584, 16)
         Send(ChrW(&H1A) & s.Length.ToString("X8") & s)
     End Sub
@@ -823,7 +825,11 @@ Partial Friend Class Device
         If UpErr <> "" Then Fail(UpErr) : Return
         Log("  stored " & UpName & " (" & f.Data.Length & " bytes)")
         Select Case Cmd
-            Case "U47", "U48", "U49" : Cur().Files(UpName) = f
+            Case "U47", "U48"           ' an object file becomes the current file (e_hard >= 4485)
+                Cur().Files(UpName) = f
+                SelectFile(UpName)
+                Return
+            Case "U49" : Cur().Files(UpName) = f
             Case "U46" : Cur().Sys("CM.SYS") = f
             Case "U4D2" : RootFiles(UpName) = f
             Case Else : Stored12(f)

@@ -1,0 +1,82 @@
+Imports System.Diagnostics
+Imports System.Net.Sockets
+Imports Microsoft.Win32
+
+''' <summary>
+''' Starts the device stand-in and one automation engine (remote_class11, as airConnectCom loads it)
+''' for every test: Module1 holds the program's state, so one engine serves the whole run.
+''' </summary>
+Public Class EngineFixture
+    Implements IDisposable
+
+    Public Const LanPort As Integer = 18080
+    Public Const UsbPort As Integer = 18082
+    Public ReadOnly Folder As String = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c)
+    Public Device As Process
+    Public Engine As airConnect.remote_class11
+    Public ReadOnly DeviceLog As New Text.StringBuilder
+
+    Public Sub New()
+        ' The installer's step: ExePath under both keys the code reads.
+        For Each key As String In {"SOFTWARE\RALMEDEX INSIGHT\airConnect\Basic", "SOFTWARE\SYVAREL\airConnect\Basic"}
+            Registry.LocalMachine.CreateSubKey(key).SetValue("ExePath", Folder)
+        Next
+        Environment.SetEnvironmentVariable("AIRCONNECT_USB_PORT", CStr(UsbPort))
+        Dim info As New ProcessStartInfo("mono", "airDevice.exe --lan " & LanPort & " --usb " & UsbPort)
+        info.UseShellExecute = False
+        info.RedirectStandardOutput = True
+        info.WorkingDirectory = Folder
+        Device = Process.Start(info)
+        AddHandler Device.OutputDataReceived, Sub(s, e)
+                                                  SyncLock DeviceLog
+                                                      DeviceLog.AppendLine(e.Data)
+                                                  End SyncLock
+                                              End Sub
+        Device.BeginOutputReadLine()
+        WaitForPort(LanPort)
+        Engine = New airConnect.remote_class11()
+        Assert.True(Engine.com_check("LAN", LanPort, "127.0.0.1"), airConnect.command_err)
+    End Sub
+
+    Private Shared Sub WaitForPort(ByVal port As Integer)
+        For i As Integer = 1 To 100
+            Try
+                Using c As New TcpClient("127.0.0.1", port)
+                End Using
+                Exit Sub
+            Catch ex As SocketException
+                Threading.Thread.Sleep(100)
+            End Try
+        Next
+    End Sub
+
+    ''' <summary>Runs code on the forms' thread, as remote_class11 does.</summary>
+    Public Sub OnForms(ByVal code As MethodInvoker)
+        airConnect.Remote.Invoke(code)
+    End Sub
+
+    ''' <summary>Lines the device stand-in printed since the mark.</summary>
+    Public Function LogSince(ByVal mark As Integer) As String
+        SyncLock DeviceLog
+            Return DeviceLog.ToString().Substring(mark)
+        End SyncLock
+    End Function
+
+    Public Function LogMark() As Integer
+        SyncLock DeviceLog
+            Return DeviceLog.Length
+        End SyncLock
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Try
+            Device.Kill()
+        Catch ex As Exception
+        End Try
+    End Sub
+End Class
+
+<CollectionDefinition("engine")>
+Public Class EngineCollection
+    Implements ICollectionFixture(Of EngineFixture)
+End Class
