@@ -92,6 +92,9 @@ Partial Friend Class formRemote
         End If
         command_mode = -1
         frmMemConfig.ShowDialog()
+        ' Under Mono the owner counts as disabled during ShowDialog, so a Set inside the dialog
+        ' keeps SSTab1 disabled (SetTargetActionTabDataToParameter restores what it read).
+        SSTab1.Enabled = True
         command_mode = 0
     End Sub
 
