@@ -708,8 +708,8 @@ Prog_Err:
     End Function
 
     ''' <summary>
-    ''' Returns the text after the last backslash. Returns "" when the path is shorter than four
-    ''' characters, has no backslash, or ends with one. Example: "C:\dir\log.txt" gives "log.txt".
+    ''' Returns the text after the last backslash or slash. Returns "" when the path is shorter than four
+    ''' characters, has neither, or ends with one. Example: "C:\dir\log.txt" gives "log.txt".
     ''' </summary>
     Function get_file_name(ByRef strPath As String) As String
 
@@ -720,11 +720,11 @@ Prog_Err:
 
         str_temp = ""
 
-        If Len(strPath) >= 4 AndAlso 0 <> InStr(strPath, "\") Then
+        If Len(strPath) >= 4 AndAlso 0 <> InStr(Replace(strPath, "/", "\"), "\") Then
 
             For i = Len(strPath) To 1 Step -1
 
-                If Mid(strPath, i, 1) = "\" Then
+                If Mid(strPath, i, 1) = "\" Or Mid(strPath, i, 1) = "/" Then
 
                     get_file_name = Right(strPath, Len(strPath) - (i))
                     Exit Function

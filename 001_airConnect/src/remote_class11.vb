@@ -1922,10 +1922,10 @@ Friend Class UniversalCommand
     ''' Univ_Mode of formRemote.univ_cmd_exec: 0 sends "V00" (no options), any other value "V01"
     ''' with opt1 and opt2.
     ''' </summary>
-    Friend Enum Mode As Short
-        GPIB_RS232C_SER_ENET = 0
-        START_GPIB_RS232C_SER_ENET = 1
-    End Enum
+    Friend Class Mode
+        Public Const GPIB_RS232C_SER_ENET As Short = 0
+        Public Const START_GPIB_RS232C_SER_ENET As Short = 1
+    End Class
 End Class
 
 ''' <summary>

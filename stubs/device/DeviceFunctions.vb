@@ -219,7 +219,8 @@ Partial Friend Class Device
                 If Cmd = "UCA1" Then
                     ClockOffset = v - DateTime.Now
                 Else
-                    DiffMin = CInt(Math.Max(-1439, Math.Min(1439, Math.Round((v - SysNow()).TotalMinutes))))
+                    DiffMin = CInt(Math.Round((v - SysNow()).TotalMinutes))
+                    If Math.Abs(DiffMin) > 1439 Then ClockOffset = v - DateTime.Now : DiffMin = 0 ' hhmm holds less than a day
                 End If
                 Log("  " & If(Cmd = "UCA1", "system", "writer") & " time " & t)
                 Reply("[C]")
