@@ -9,8 +9,9 @@ Imports Microsoft.Win32
 Public Class EngineFixture
     Implements IDisposable
 
-    Public Const LanPort As Integer = 18080
-    Public Const UsbPort As Integer = 18082
+    ' Free ports, so that two runs on one machine do not meet.
+    Public Shared ReadOnly LanPort As Integer = FreePort()
+    Public Shared ReadOnly UsbPort As Integer = FreePort()
     Public ReadOnly Folder As String = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c)
     Public Device As Process
     Public Engine As airConnect.remote_class11
@@ -37,6 +38,13 @@ Public Class EngineFixture
         Engine = New airConnect.remote_class11()
         Assert.True(Engine.com_check("LAN", LanPort, "127.0.0.1"), airConnect.command_err)
     End Sub
+
+    Private Shared Function FreePort() As Integer
+        Dim l As New TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start()
+        FreePort = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+        l.Stop()
+    End Function
 
     Private Shared Sub WaitForPort(ByVal port As Integer)
         For i As Integer = 1 To 100

@@ -58,7 +58,7 @@ Friend Class formCheck_Sum
                 Me.Command1.Enabled = True
                 Cursor = System.Windows.Forms.Cursors.Default
                 If command_mode > 0 Then Remote.Reset_ESC()
-                If command_disp Then Me.Close()
+                If command_mode > 0 Then Me.Close()
                 Exit Sub
             End If
         End If

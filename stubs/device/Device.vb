@@ -555,13 +555,14 @@ Partial Friend Class Device
             Case "UB2"
                 If Not Folders.ContainsKey(a) Then Fail("201:MODULE NOT FOUND") : Return True
                 Folders.Remove(a)
+                If a = CurName Then CurName = ""
                 Reply("[C]")
             Case "UFA"                  ' format: everything
-                Folders.Clear() : RootFiles.Clear() : Logs.Clear() : NoModule = New YimFolder("")
+                Folders.Clear() : RootFiles.Clear() : Logs.Clear() : NoModule = New YimFolder("") : CurName = ""
                 Reply("[C]")
             Case "UFC"                  ' format mode 0: control files; mode 1: control files and YIM folders
                 RootFiles.Clear()
-                If a = "1" Then Folders.Clear()
+                If a = "1" Then Folders.Clear() : CurName = ""
                 Reply("[C]")
             Case "U971"
                 Reply(m.CurFile.PadRight(255) & List("YIM-FILE-LIST", m.Files.Keys) & "[C]")
@@ -616,7 +617,7 @@ Partial Friend Class Device
                 SendFile(RootFiles, a)
             Case "U4C"
                 If Not m.Sys.ContainsKey("CM.SYS") Then Fail("201:FILE NOT FOUND") : Return True
-                Reply(Image(m.Sys("CM.SYS")) & "[C]")
+                ReplyImage(m.Sys("CM.SYS"))
             Case "UB7"
                 If Not a.EndsWith(".YIM") OrElse a.Length < 5 Then Fail("208:MODULE NAME ERROR") : Return True
                 B7Dir = New YimFolder(a)
@@ -852,7 +853,16 @@ Partial Friend Class Device
 
     Private Sub SendFile(ByVal d As SortedDictionary(Of String, SdFile), ByVal n As String)
         If Not d.ContainsKey(n) Then Fail("201:FILE NOT FOUND") : Return
-        Reply(Image(d(n)) & "[C]")
+        ReplyImage(d(n))
+    End Sub
+
+    ''' <summary>The header line first, then after the pause the bytes and "[C]": the program reads the
+    ''' header alone and takes a "%" in it for an error, not one in the data.</summary>
+    Private Sub ReplyImage(ByVal f As SdFile)
+        Dim s As String = Image(f)
+        Dim n As Integer = s.IndexOf(vbCrLf) + 2
+        Reply(s.Substring(0, n))
+        Reply(s.Substring(n) & "[C]")
     End Sub
 
     '----- UB7: YIM folder from the PC; per file a hex header and the bytes, answered by a line -----
