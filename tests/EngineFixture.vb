@@ -10,6 +10,7 @@ Public Class EngineFixture
     Implements IDisposable
 
     ' Free ports, so that two runs on one machine do not meet.
+    Private Shared ReadOnly Rnd As New Random()
     Public Shared ReadOnly LanPort As Integer = FreePort()
     Public Shared ReadOnly UsbPort As Integer = FreePort()
     Public ReadOnly Folder As String = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c)
@@ -36,14 +37,25 @@ Public Class EngineFixture
         Device.BeginOutputReadLine()
         WaitForPort(LanPort)
         Engine = New airConnect.remote_class11()
-        Assert.True(Engine.com_check("LAN", LanPort, "127.0.0.1"), airConnect.command_err)
+        If Not Engine.com_check("LAN", LanPort, "127.0.0.1") Then
+            Dispose()
+            Assert.Fail(airConnect.command_err)
+        End If
     End Sub
 
+    ' Below &H8000: the program reads the port back with Val("&H" & Port.Text), which makes 8000-FFFF
+    ' negative, and the system's own free ports lie above it.
     Private Shared Function FreePort() As Integer
-        Dim l As New TcpListener(Net.IPAddress.Loopback, 0)
-        l.Start()
-        FreePort = CType(l.LocalEndpoint, Net.IPEndPoint).Port
-        l.Stop()
+        Do
+            Dim p As Integer = Rnd.Next(10000, 32000)
+            Dim l As New TcpListener(Net.IPAddress.Loopback, p)
+            Try
+                l.Start()
+                l.Stop()
+                Return p
+            Catch ex As SocketException
+            End Try
+        Loop
     End Function
 
     Private Shared Sub WaitForPort(ByVal port As Integer)

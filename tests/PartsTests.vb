@@ -43,6 +43,21 @@ Public Class PartsTests
         Loop
     End Sub
 
+    ' Below &H8000: Comm_RESET reads the port box with Val("&H" & Port.Text), a 16-bit signed value.
+    Private Shared Function FreePort() As Integer
+        Dim r As New Random()
+        Do
+            Dim p As Integer = 20000 + r.Next(12000)
+            Try
+                Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, p)
+                l.Start()
+                l.Stop()
+                Return p
+            Catch ex As Net.Sockets.SocketException
+            End Try
+        Loop
+    End Function
+
     Private Shared Function TempDir(ByVal name As String) As String
         Dim d As String = Path.Combine(Path.GetTempPath(), "parts_" & Process.GetCurrentProcess().Id, name)
         If Directory.Exists(d) Then Directory.Delete(d, True)
@@ -184,10 +199,15 @@ Public Class PartsTests
 
     <Fact>
     Public Sub Listener_ConnectsToADeviceThatAnnouncesItself()
-        Const port2 As Integer = 18084
-        Assert.Equal(2, OnFormsGet(Function() Remote.WinSock2.CtlState))      ' listening since Remote_Load
+        Dim lan2 As Integer = FreePort(), listenPort As Integer = FreePort()
+        ' Listen on a free port (Winsock2_Listen rebinds once Etr2StartFlag is cleared), so that
+        ' another run on this machine cannot take the announcement.
+        F.OnForms(Sub()
+                      Etr2StartFlag = False
+                      Remote.Winsock2_Listen(listenPort)
+                  End Sub)
         Dim log2 As New Text.StringBuilder
-        Dim info As New ProcessStartInfo("mono", "airDevice.exe --lan " & port2 & " --usb " & (port2 + 1) & " --announce 127.0.0.1:" & winsock2_num)
+        Dim info As New ProcessStartInfo("mono", "airDevice.exe --lan " & lan2 & " --usb " & FreePort() & " --announce 127.0.0.1:" & listenPort)
         info.UseShellExecute = False
         info.RedirectStandardOutput = True
         info.WorkingDirectory = F.Folder
@@ -201,22 +221,23 @@ Public Class PartsTests
         Try
             ' Winsock2_ConnectionRequest reads "[7F000001" & hex port & "P1300]", then (automation)
             ' Comm_RESET to that address and Reset_ESC.
-            WaitFor(Function()
-                        SyncLock log2
-                            Return log2.ToString().Contains("[LAN] ESC")
-                        End SyncLock
-                    End Function, "the program at the announcing device")
-            WaitFor(Function() OnFormsGet(Function() ether_msg = "" AndAlso Remote.Port.Text = "46A4"), "the link to the announced port")
+            WaitFor(Function() OnFormsGet(Function() ether_msg = "" AndAlso Remote.Port.Text = lan2.ToString("X4")), "the link to the announced port")
             Assert.Equal("127.0.0.1", OnFormsGet(Function() Remote.cmbAddress.Text))
             Assert.Equal(0S, Remote.Comm_Err)
             Assert.Equal(1S, COM_MODE)
+            SyncLock log2
+                Assert.Contains("[LAN] ESC", log2.ToString())
+            End SyncLock
         Finally
             Assert.True(E.com_check("LAN", EngineFixture.LanPort, "127.0.0.1"), command_err)
             dev2.Kill()
             dev2.WaitForExit()
-            ' The announcing link closes with the device; listen again as after a lost link.
+            ' The announcing link closes with the device; listen again as before.
             WaitFor(Function() OnFormsGet(Function() Remote.WinSock2.CtlState) = 0, "the announce link closed")
-            F.OnForms(Sub() Remote.Winsock2_Listen(winsock2_num))
+            F.OnForms(Sub()
+                          Etr2StartFlag = False
+                          Remote.Winsock2_Listen(winsock2_num)
+                      End Sub)
         End Try
     End Sub
 
@@ -229,9 +250,8 @@ Public Class PartsTests
             Assert.True(E.com_check("USB", 0, ""), command_err)
             Assert.Equal(3S, COM_MODE)
             Assert.True(airUSB.isOpen)
-            Dim log As String = F.LogSince(m)
-            Assert.Contains("[USB] CAN", log)
-            Assert.Contains("[USB] U62", log)
+            ' Reset (CAN), then the parameters: U62 (Para_Rcv) or 0x1A (Para_Get).
+            Assert.Matches("\[USB\] CAN\n\[USB\] ~[^\n]*\n\[USB\] (U62|1A)", F.LogSince(m).Replace(vbCr, ""))
         Finally
             Assert.True(E.com_check("LAN", EngineFixture.LanPort, "127.0.0.1"), command_err)
             If airUSB.isOpen Then F.OnForms(Sub() airUSB.USB_CloseDevice())
@@ -248,8 +268,12 @@ Public Class PartsTests
         Dim name As String = "PTROOT.TXT"
         IO.File.WriteAllText(Path.Combine(d, name), "root file")
         Assert.True(E.ctrl_dosfile_download(Path.Combine(d, name).Replace("/", "\")), command_err)
-        ' An interactive communication check lists the root files in the tree.
+        ' An interactive communication check that reads the lists (Para_Rcv, as the standalone
+        ' program does) puts the root files in the tree.
+        Dim rcv As Boolean = Para_Rcv_Flag
+        Para_Rcv_Flag = True
         F.OnForms(Sub() Remote.Comm_Test_Click(Nothing, EventArgs.Empty))
+        Para_Rcv_Flag = rcv
         Dim findNode As Func(Of TreeNode) = Function() OnFormsGet(Function() frmTreeView.RootNode.Nodes.Cast(Of TreeNode).FirstOrDefault(Function(n) n.Text = name))
         Dim node As TreeNode = findNode()
         Assert.NotNull(node)
