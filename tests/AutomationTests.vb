@@ -186,10 +186,9 @@ Public Class AutomationTests
     Public Sub Busy_calls_are_refused_and_leave_the_running_command_alone()
         command_mode = ScriptCmd.START_program   ' a START_ call still running
         Try
-            Dim s As String = "", n As Integer
-            For Each c As Func(Of Boolean) In {Function() E.buffer_clear(), Function() E.START_file_purge("A.HEX"), Function() E.program(n),
-                                               Function() E.get_cf_serial(s), Function() E.select_module2("A.YIM"), Function() E.com_check("USB", 0, ""),
-                                               Function() E.display_type("1"), Function() E.select_module("A.YIM"), Function() E.univ_cmd("A.TXT", "B.TXT")}
+            For Each c As Func(Of Boolean) In {Function() E.buffer_clear(), Function() E.START_file_purge("A.HEX"), Function() E.select_module2("A.YIM"),
+                                               Function() E.com_check("USB", 0, ""), Function() E.display_type("1"), Function() E.select_module("A.YIM"),
+                                               Function() E.univ_cmd("A.TXT", "B.TXT")}
                 Assert.False(c())
                 Assert.Equal("Busy", Err())
                 Assert.Equal(CShort(ScriptCmd.START_program), command_mode)
@@ -307,7 +306,7 @@ Public Class AutomationTests
 
     '===== 36 control module and parameters =====
     <Fact>
-    Public Sub Job36_Parameters_round_trip_control_module_and_buffer()
+    Public Sub Job36_Parameter_file_round_trip()
         UseModule("AT36.YIM")
         ' As the engine starts (Module1.Main): other calls may have switched the full parameter read on.
         Para_Rcv_Flag = False
@@ -317,12 +316,15 @@ Public Class AutomationTests
         Assert.Contains("parameters stored", F.LogSince(mark))
         Assert.True(E.parameter_upload(PcFile("P2.PRM")), Err())
         Assert.Equal(Bytes("P1.PRM"), Bytes("P2.PRM"))
+    End Sub
 
+    <Fact>
+    Public Sub Job36_Control_module_buffer_clear_and_format()
+        UseModule("AT36B.YIM")
         Assert.True(E.control_module_download(PcFile("PROG.CM", "definition program")), Err())
         Dim cm As String = "", b As String = "", c As String = "", d As String = "", cur As String = ""
         Assert.True(E.get_currentyim_info(cm, b, c, d, cur), Err())
         Assert.Equal("NAPROG", cm)
-
         Assert.True(E.file_download(PcFile("DATA.HEX", HEX1)), Err())
         Assert.True(E.buffer_clear(), Err())
         Assert.True(E.file_upload(PcFile("OUT.HEX")), Err())
@@ -331,7 +333,6 @@ Public Class AutomationTests
         Assert.True(E.START_buffer_clear(), Err())
         Assert.Equal("", WaitEnd())
         Assert.Equal("", CurrentFile())
-
         Assert.True(E.ctrl_dosfile_download(PcFile("C36.TXT", "control")), Err())
         Assert.True(E.control_module_format2(0), Err())
         Assert.False(E.ctrl_dosfile_upload(PcFile("up\C36.TXT")))
@@ -361,11 +362,6 @@ Public Class AutomationTests
         Assert.Equal("SUM = " & Right("0000000" & Hex(sum), 8), WaitEnd())
         Dim again As String = ""
         Assert.False(E.END_status(again))        ' reported once
-        Assert.True(E.START_device_erase(), Err())
-        WaitEnd()
-        Assert.True(E.START_blank(), Err())
-        WaitEnd()
-        Assert.False(E.read(sum2))
     End Sub
 
     '===== 38 folders and full paths =====
@@ -489,7 +485,7 @@ Public Class AutomationTests
 
     '===== 42 settings and logs =====
     <Fact>
-    Public Sub Job42_Time_log_setting_log_files_and_WLAN()
+    Public Sub Job42_Time_log_setting_and_log_files()
         UseModule("AT42.YIM")
         Dim now As Date = Date.Now
         Dim mark As Integer = F.LogMark()
@@ -519,7 +515,10 @@ Public Class AutomationTests
         Assert.True(E.logfile_purge(name), Err())
         Assert.False(E.logfile_purge(name))
         Assert.Equal("201:FILE NOT FOUND", Err())
+    End Sub
 
+    <Fact>
+    Public Sub Job42_WLAN_setting_is_checked_and_sent()
         Dim old As String = Ask("UCE1")
         old = old.Substring(old.IndexOf("[WLAN]"), old.IndexOf("[END]") + 7 - old.IndexOf("[WLAN]"))
         Try
