@@ -199,7 +199,7 @@ Public Class MainWindowTests
         Assert.Equal("USB", Remote.P_NO_D.Text)
     End Sub
 
-    <Fact(Skip:="formRemote.8.vb:683 (Comm_Test_Click) sets SSTab1.SelectedIndex = 0 while Key_onoff(0) still has SSTab1 disabled; SSTab1_Selecting (formRemote.12.vb:589) then sees page 0 disabled and cancels, so the window stays on a locked tab")>
+    <Fact>
     Public Sub CommunicationCheckFailureLocksTabsAndListens()
         Dim saved As Integer = winsock2_num
         Try

@@ -674,7 +674,10 @@ Partial Friend Class formRemote
         End If
         command_mode = -1
         Key_onoff(0)
-        If COMM_TEST_GO() = 2 Then
+        a = COMM_TEST_GO()
+        ' Enabled again first: tab 0 of a disabled SSTab1 cannot be selected.
+        Key_onoff(1)
+        If a = 2 Then
             Comm_Err = 1
             Ope_Lock()
             For a = 1 To 4
@@ -684,7 +687,6 @@ Partial Friend Class formRemote
             Etr2StartFlag = False
             Winsock2_Listen(winsock2_num)
         End If
-        Key_onoff(1)
         command_mode = 0
     End Sub
 
