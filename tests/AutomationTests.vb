@@ -549,7 +549,7 @@ Public Class AutomationTests
         Assert.Equal("123:Folder Path Error", Err())
     End Sub
 
-    <Fact(Skip:="batch_download upper-cases the PC paths (formFile.vb:2823, 2861 ToUpper; 1992, 2058 UCase): no file is found on a case-sensitive file system")>
+    <Fact>
     Public Sub Job43_batch_download_of_a_prepared_folder()
         PcFile("AT43B\Config\AT43B.CM", "definition program")
         PcFile("AT43B\Object\DATA.HEX", HEX1)

@@ -853,7 +853,7 @@ Public Class FileOperationTests
         Return W(dir)
     End Function
 
-    <Fact(Skip:="Fails on a case-sensitive file system: Batch_Download_before_check upper-cases the full paths My.Computer.FileSystem.GetFiles returns (formFile.vb:2823, 2861; absolute under Mono even for a relative folder), so the FUNC 45 step (formFile.vb:1992) answers 100:File not found. (formFile.vb:1121).")>
+    <Fact>
     Public Sub BatchDownload_PreparedFolderBecomesTheCurrentModuleWithItsFiles()
         Dim d As String = TempDir("batch")
         Assert.Equal("", HiddenFile(98, "FUNC 62", W(Path.Combine(d, "FOB.PRM"))))

@@ -626,7 +626,7 @@ Public Class MainWindowTests
         Assert.Equal("", Device(m))
     End Sub
 
-    <Fact(Skip:="formFile.vb:235 upper-cases the whole path (command_str = UCase(tbuf)); FUNC43_EXECUTE's Dir(data) then finds no file on a case-sensitive file system and the job ends with ""100:File not found.""")>
+    <Fact>
     Public Sub HardVersionIsSetFromAFileAndGot()
         IO.File.WriteAllText(IO.Path.Combine(Work, "MW.HVR"), "7.65" & vbCrLf)
         Dim job As IAsyncResult = Start(Remote, "cmdSetHardVersion_Click")

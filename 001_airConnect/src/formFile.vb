@@ -154,7 +154,7 @@ Friend Class formFile
                     SI_exec_flg = True
                     command_mode = 1232
                     command_err = ""
-                    command_str = UCase(tbuf)
+                    command_str = tbuf
                     ret = FUNC43_EXECUTE()
                 Else
                     ret = 1
@@ -232,7 +232,7 @@ Friend Class formFile
                 SI_exec_flg = True
                 command_mode = 1232
                 command_err = ""
-                command_str = UCase(tbuf)
+                command_str = tbuf
                 ret = FUNC43_EXECUTE()
                 If ret = 0 Then
                     MsgBox(command_err, MsgBoxStyle.Critical, "Set Hard Version")
@@ -1989,7 +1989,7 @@ ErrorHandler:
 
         command_mode = 69
         command_err = ""
-        command_str = UCase(dtbuf)
+        command_str = dtbuf
         File_ACT = "FUNC 45"
         ' Each step runs on a new formFile that is never shown, so File_Shown does not run.
         ' File_Load and File_RW_Click are called directly, and the path comes from command_str.
@@ -2055,7 +2055,7 @@ ErrorHandler:
             ' 67 likewise keeps FUNC43_EXECUTE off the File_bin_Send_start path.
             command_mode = 67 'FUNC 43
             command_err = ""
-            command_str = UCase(fname)
+            command_str = fname
             File_ACT = "FUNC 43"
             File = New formFile
             File.File_Load(Nothing, New System.EventArgs())
@@ -2820,7 +2820,6 @@ ErrorHandler:
         strCMFilepath = ""
         strPRMFilepath = ""
         For Each foundFile As String In My.Computer.FileSystem.GetFiles(strFolderPath_YIM_Config)
-            foundFile = foundFile.ToUpper
             strBuf = get_file_name(foundFile)
             If check_String_Zenkaku(strBuf) Then
                 ErrStr = "165:File Name Error."
@@ -2829,7 +2828,7 @@ ErrorHandler:
 
             ' Config must hold exactly one .CM and one .PRM. A second file of either kind gives
             ' 164 and a missing one gives 163. Any other file in Config is treated as a bundle.
-            If Microsoft.VisualBasic.Right(foundFile, 3) = ".CM" Then
+            If UCase(Microsoft.VisualBasic.Right(foundFile, 3)) = ".CM" Then
                 If strCMFilepath = "" Then
                     strCMFilepath = foundFile
                 Else
@@ -2839,7 +2838,7 @@ ErrorHandler:
                 Continue For
             End If
 
-            If Microsoft.VisualBasic.Right(foundFile, 4) = ".PRM" Then
+            If UCase(Microsoft.VisualBasic.Right(foundFile, 4)) = ".PRM" Then
                 If strPRMFilepath = "" Then
                     strPRMFilepath = foundFile
                 Else
@@ -2858,7 +2857,6 @@ ErrorHandler:
         End If
 
         For Each foundFile As String In My.Computer.FileSystem.GetFiles(strFolderPath_YIM_Object)
-            foundFile = foundFile.ToUpper
             strBuf = get_file_name(foundFile)
             If check_String_Zenkaku(strBuf) Then
                 ErrStr = "165:File Name Error."
@@ -2866,7 +2864,7 @@ ErrorHandler:
             End If
 
             ' In Object, .YSM files are bundles and everything else is an object.
-            If Microsoft.VisualBasic.Right(foundFile, 4) = ".YSM" Then
+            If UCase(Microsoft.VisualBasic.Right(foundFile, 4)) = ".YSM" Then
                 lstBundle.Items.Add(foundFile)
             Else
                 lstObject.Items.Add(foundFile)

@@ -503,9 +503,9 @@ Err_SUB:
 		Dim wData As String
 		wFsize = FileLen(data)
 		For cnt = Len(data) To 1 Step -1
-			If Mid(data, cnt, 1) = "\" Then
+			If Mid(data, cnt, 1) = "\" Or Mid(data, cnt, 1) = "/" Then
 				' filename is ByRef, so the caller gets the upper-cased name after the last
-				' backslash. With no backslash the passed value stays.
+				' backslash or slash. With neither the passed value stays.
 				filename = UCase(Mid(data, cnt + 1))
 				Exit For
 			End If
