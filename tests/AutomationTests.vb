@@ -307,15 +307,23 @@ Public Class AutomationTests
     '===== 36 control module and parameters =====
     <Fact>
     Public Sub Job36_Parameter_file_round_trip()
-        UseModule("AT36.YIM")
-        ' As the engine starts (Module1.Main): other calls may have switched the full parameter read on.
+        ' As the engine starts (Module1.Main): earlier calls may have switched the full parameter read on.
+        Dim was As Boolean = Para_Rcv_Flag
         Para_Rcv_Flag = False
-        Assert.True(E.parameter_upload(PcFile("P1.PRM")), Err())
-        Dim mark As Integer = F.LogMark()
-        Assert.True(E.parameter_download(PcFile("P1.PRM")), Err())
-        Assert.Contains("parameters stored", F.LogSince(mark))
-        Assert.True(E.parameter_upload(PcFile("P2.PRM")), Err())
-        Assert.Equal(Bytes("P1.PRM"), Bytes("P2.PRM"))
+        Try
+            UseModule("AT36.YIM")
+            Assert.True(E.file_download(PcFile("P36.HEX", HEX1)), Err())   ' the parameters now name P36.HEX
+            Assert.True(E.parameter_upload(PcFile("P1.PRM")), Err())
+            Dim p1 As String = IO.File.ReadAllText(Path.Combine(Pc, "P1.PRM"))
+            Assert.Contains(p1.Substring(0, 32 * 68), Ask("U62"))          ' records 1-32 = the device's rows
+            Dim mark As Integer = F.LogMark()
+            Assert.True(E.parameter_download(PcFile("P1.PRM")), Err())
+            Assert.Contains("parameters stored", F.LogSince(mark))
+            Assert.True(E.parameter_upload(PcFile("P2.PRM")), Err())
+            Assert.Equal(Bytes("P1.PRM"), Bytes("P2.PRM"))
+        Finally
+            Para_Rcv_Flag = was
+        End Try
     End Sub
 
     <Fact>

@@ -1834,7 +1834,7 @@ Friend Enum ScriptCmd As Short
     file_download = 65                  ' FUNC 41
     dosfile_download = 67               ' FUNC 43
     control_module_download = 69        ' FUNC 45 (Batch_Download_EXECUTE)
-    univ_cmd2 = 82                      ' EVENT_STATUS that univ_cmd2_status waits for
+    univ_cmd2 = 81                      ' EVENT_MACRO_LOAD: univ_cmd_exec and its END turn it into 82, which univ_cmd2_status waits for
     parameter_download = 97             ' FUNC 61 (Batch_Download_EXECUTE)
     parameter_upload = 98               ' FUNC 62 (COMM_TEST_GO)
     select_module = 176                 ' UB0 (formFUNC123 waits for 176)
