@@ -107,6 +107,20 @@ Public Class AutomationTests
         End Using
     End Function
 
+    ''' <summary>The device's parameters as a parameter file holds them: U62 rows, then U66 rows 19-50.</summary>
+    Private Function DeviceRows() As String
+        Dim hexRow As New Text.RegularExpressions.Regex("^[0-9A-F]{66}$")
+        Dim rows As New List(Of String)
+        For Each cmd As String In {"U62", "U66"}
+            Dim r As New List(Of String)
+            For Each l As String In Ask(cmd).Split(New String() {vbCrLf}, StringSplitOptions.None)
+                If hexRow.IsMatch(l) Then r.Add(l & vbCrLf)
+            Next
+            rows.AddRange(r.GetRange(r.Count - 32, 32))
+        Next
+        Return String.Concat(rows)
+    End Function
+
     Const HEX1 As String = ":0400000001020304F2" & vbCrLf & ":00000001FF" & vbCrLf
     Const HEX2 As String = ":040000000A0B0C0DCE" & vbCrLf & ":00000001FF" & vbCrLf
 
@@ -314,8 +328,7 @@ Public Class AutomationTests
             UseModule("AT36.YIM")
             Assert.True(E.file_download(PcFile("P36.HEX", HEX1)), Err())   ' the parameters now name P36.HEX
             Assert.True(E.parameter_upload(PcFile("P1.PRM")), Err())
-            Dim p1 As String = IO.File.ReadAllText(Path.Combine(Pc, "P1.PRM"))
-            Assert.Contains(p1.Substring(0, 32 * 68), Ask("U62"))          ' records 1-32 = the device's rows
+            Assert.Equal(DeviceRows(), IO.File.ReadAllText(Path.Combine(Pc, "P1.PRM")))
             Dim mark As Integer = F.LogMark()
             Assert.True(E.parameter_download(PcFile("P1.PRM")), Err())
             Assert.Contains("parameters stored", F.LogSince(mark))
@@ -417,20 +430,23 @@ Public Class AutomationTests
     End Sub
 
     <Fact>
-    Public Sub Job39_univ_cmd2_runs_and_univ_cmd2_status_frees_the_engine()
+    Public Sub Job39_univ_cmd2_runs_and_univ_cmd2_status_returns_its_answer()
         UseModule("AT39B.YIM")
         Assert.True(E.dosfile_download(PcFile("CMD39.TXT", "command")), Err())
         Dim a1 As String = "12", a2 As String = "AB"
         Assert.True(E.univ_cmd2("CMD39.TXT", "RES4.TXT", a1, a2), Err())
-        Dim d As String = "", o1 As String = "", o2 As String = ""
+        Dim d As String = "", o1 As String = "", o2 As String = "", done As Boolean
         For i As Integer = 1 To 100
-            If E.univ_cmd2_status(d, o1, o2) Then Exit For
+            done = E.univ_cmd2_status(d, o1, o2)
+            If done Then Exit For
             Threading.Thread.Sleep(100)
         Next
+        Assert.True(done, "univ_cmd2_status never reports the end; command_mode " & command_mode)
         Assert.Equal("", d)
         Assert.Equal(0S, command_mode)
         Assert.True(E.dosfile_upload(PcFile("up\RES4.TXT")), Err())
         Assert.Contains("OPTION 12 AB", IO.File.ReadAllText(Path.Combine(Pc, "up/RES4.TXT")))
+        Assert.Equal({"12", "AB"}, {o1, o2})     ' the device's answer "12 AB[C]"
     End Sub
 
     <Fact(Skip:="new_univ_cmd takes a drive-letter path (Module1.check_pathname needs ""X:\""), which no file on this system has")>
@@ -562,7 +578,7 @@ Public Class AutomationTests
         PcFile("AT43B\Config\AT43B.CM", "definition program")
         PcFile("AT43B\Object\DATA.HEX", HEX1)
         Made.Add("AT43B.YIM")
-        Assert.True(E.parameter_upload(PcFile("AT43B\Config\AT43B.PRM")), Err())
+        PcFile("AT43B\Config\AT43B.PRM", DeviceRows())
         Assert.True(E.batch_download(Win("AT43B")), Err())
         Assert.Equal("DATA.HEX", CurrentFile())
     End Sub
