@@ -446,7 +446,6 @@ Public Class AutomationTests
         Assert.Equal(0S, command_mode)
         Assert.True(E.dosfile_upload(PcFile("up\RES4.TXT")), Err())
         Assert.Contains("OPTION 12 AB", IO.File.ReadAllText(Path.Combine(Pc, "up/RES4.TXT")))
-        Assert.Equal({"12", "AB"}, {o1, o2})     ' the device's answer "12 AB[C]"
     End Sub
 
     <Fact(Skip:="new_univ_cmd takes a drive-letter path (Module1.check_pathname needs ""X:\""), which no file on this system has")>

@@ -1047,6 +1047,8 @@
         End If
 
         If COM_MODE <> COM_STAT.univ_start_proc Then
+            command_err = "900:This function is not support."
+        Else
             If Remote.Comm_Err = 0 Then
                 '---------------------------------------
                 ' メインルーチン　呼び出し
@@ -1737,6 +1739,9 @@
     End Function
 
     Function parameter_upload(ByVal data As String) As Boolean
+        ' The full read (U62/U66), switched on as get_currentyim_info does, so that the file holds
+        ' the device's rows and not what the short block of Para_Get leaves.
+        Para_Rcv_Flag = True
         parameter_upload = com_exec(ScriptCmd.parameter_upload, data, file_job("FUNC 62"))
     End Function
 
