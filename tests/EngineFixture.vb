@@ -45,7 +45,7 @@ Public Class EngineFixture
 
     ' Below &H8000: the program reads the port back with Val("&H" & Port.Text), which makes 8000-FFFF
     ' negative, and the system's own free ports lie above it.
-    Private Shared Function FreePort() As Integer
+    Friend Shared Function FreePort() As Integer
         Do
             Dim p As Integer = Rnd.Next(10000, 32000)
             Dim l As New TcpListener(Net.IPAddress.Loopback, p)

@@ -125,23 +125,6 @@ Public Class MainWindowTests
         Return F.LogSince(mark)
     End Function
 
-    Private Shared NextPort As Integer = 18100
-
-    ''' <summary>A free port below 8000 hex: the program reads its 4-digit port field with Val("&amp;H..."), a signed 16-bit value.</summary>
-    Private Shared Function FreePort() As Integer
-        For p As Integer = NextPort To 18999
-            NextPort = p + 1
-            Try
-                Dim l As New TcpListener(IPAddress.Any, p)
-                l.Start()
-                l.Stop()
-                Return p
-            Catch ex As SocketException
-            End Try
-        Next
-        Throw New Exception("no free port")
-    End Function
-
     Private Function W(ByVal name As String) As String
         Return IO.Path.Combine(Work, name).Replace("/", "\")
     End Function
@@ -203,10 +186,10 @@ Public Class MainWindowTests
     Public Sub CommunicationCheckFailureLocksTabsAndListens()
         Dim saved As Integer = winsock2_num
         Try
-            winsock2_num = FreePort()
+            winsock2_num = EngineFixture.FreePort()
             F.OnForms(Sub()
                           Remote.SSTab1.SelectedIndex = 4
-                          Remote.Port.Text = Hex(FreePort()).PadLeft(4, "0"c)
+                          Remote.Port.Text = Hex(EngineFixture.FreePort()).PadLeft(4, "0"c)
                       End Sub)
             Click(Remote, "Comm_Test_Click")
             Assert.Equal(1S, Remote.Comm_Err)
@@ -241,13 +224,13 @@ Public Class MainWindowTests
     <Fact>
     Public Sub DeviceAnnouncingItselfIsConnected()
         Dim saved As Integer = winsock2_num
-        Dim lan2 As Integer = FreePort()
+        Dim lan2 As Integer = EngineFixture.FreePort()
         Dim dev2 As Process = Nothing
         Dim out2 As New Text.StringBuilder
         Try
-            winsock2_num = FreePort()
+            winsock2_num = EngineFixture.FreePort()
             F.OnForms(Sub() Assert.True(Remote.comm_break_exec(Remote.cmbAddress.Text)))
-            Dim info As New ProcessStartInfo("mono", "airDevice.exe --lan " & lan2 & " --usb " & FreePort() & " --announce 127.0.0.1:" & winsock2_num)
+            Dim info As New ProcessStartInfo("mono", "airDevice.exe --lan " & lan2 & " --usb " & EngineFixture.FreePort() & " --announce 127.0.0.1:" & winsock2_num)
             info.UseShellExecute = False
             info.RedirectStandardOutput = True
             info.WorkingDirectory = F.Folder
