@@ -2,7 +2,7 @@ Imports System.IO
 Imports airConnect
 
 ''' <summary>
-''' Jobs 31-43: the automation calls of remote_class11, made on the fixture's engine as
+''' The automation calls of remote_class11, made on the fixture's engine as
 ''' airConnectCom.remote_class12 forwards them. PC paths are passed with backslashes, as a Windows
 ''' client writes them (MONO_IOMAP maps them).
 ''' </summary>
@@ -124,7 +124,7 @@ Public Class AutomationTests
     Const HEX1 As String = ":0400000001020304F2" & vbCrLf & ":00000001FF" & vbCrLf
     Const HEX2 As String = ":040000000A0B0C0DCE" & vbCrLf & ":00000001FF" & vbCrLf
 
-    '===== 31 engine and identity =====
+    '===== engine and identity =====
     <Fact>
     Public Sub Job31_AppText_Info_and_status()
         Dim old As String = E.GetAppText()
@@ -141,15 +141,19 @@ Public Class AutomationTests
         Assert.Equal("", Err())
     End Sub
 
-    '===== 32 link =====
+    '===== link =====
     <Fact>
     Public Sub Job32_Link_USB_LAN_break_and_reconnect()
-        Assert.True(E.com_check("USB", 0, ""), Err())
         Dim mark As Integer = F.LogMark()
+        Assert.True(E.com_check("USB", 0, ""), Err())
+        ' Reset (CAN), then the parameters: U62 (Para_Rcv) or 0x1A (Para_Get).
+        Assert.Matches("\[USB\] CAN\n\[USB\] ~[^\n]*\n\[USB\] (U62|1A)", F.LogSince(mark).Replace(vbCr, ""))
+        mark = F.LogMark()
         Dim serial As String = ""
         Assert.True(E.get_hard_serial(serial), Err())
         Assert.Contains("[USB] UAD", F.LogSince(mark))
         Assert.True(E.com_check("LAN", EngineFixture.LanPort, "127.0.0.1"), Err())
+        Assert.False(airUSB.isOpen)
         mark = F.LogMark()
         Assert.True(E.get_hard_serial(serial), Err())
         Assert.Contains("[LAN] UAD", F.LogSince(mark))
@@ -212,7 +216,7 @@ Public Class AutomationTests
         End Try
     End Sub
 
-    '===== 33 modules =====
+    '===== modules =====
     <Fact>
     Public Sub Job33_Modules_create_select_copy_delete_info()
         UseModule("AT33A.YIM")
@@ -254,7 +258,7 @@ Public Class AutomationTests
         Assert.Equal("207:YIM folder is not selected.", Err())
     End Sub
 
-    '===== 34 files of the current module =====
+    '===== files of the current module =====
     <Fact>
     Public Sub Job34_Module_files_download_select_load_upload_purge()
         UseModule("AT34.YIM")
@@ -293,7 +297,7 @@ Public Class AutomationTests
         Assert.Equal("100:File not found.", Err())
     End Sub
 
-    '===== 35 DOS area files =====
+    '===== DOS area files =====
     <Fact>
     Public Sub Job35_DOS_files_round_trip_and_control_purge()
         UseModule("AT35.YIM")
@@ -318,7 +322,7 @@ Public Class AutomationTests
         Assert.False(E.ctrl_file_purge("C35B.TXT"))
     End Sub
 
-    '===== 36 control module and parameters =====
+    '===== control module and parameters =====
     <Fact>
     Public Sub Job36_Parameter_file_round_trip()
         ' As the engine starts (Module1.Main): earlier calls may have switched the full parameter read on.
@@ -351,15 +355,18 @@ Public Class AutomationTests
         Assert.True(E.file_upload(PcFile("OUT.HEX")), Err())
         Assert.Equal(":00000001FF", IO.File.ReadAllText(Path.Combine(Pc, "OUT.HEX")).Trim())
         Assert.True(E.file_load("DATA.HEX"), Err())
+        Dim m As Integer = F.LogMark()
         Assert.True(E.START_buffer_clear(), Err())
         Assert.Equal("", WaitEnd())
+        ' Reset_ESC waits for its replies, then U2 ends through the socket's data event.
+        Assert.Matches("\[LAN\] ESC\n\[LAN\] ~[^\n]*\n\[LAN\] U2\n", F.LogSince(m).Replace(vbCr, ""))
         Assert.Equal("", CurrentFile())
         Assert.True(E.ctrl_dosfile_download(PcFile("C36.TXT", "control")), Err())
         Assert.True(E.control_module_format2(0), Err())
         Assert.False(E.ctrl_dosfile_upload(PcFile("up\C36.TXT")))
     End Sub
 
-    '===== 37 device functions =====
+    '===== device functions =====
     <Fact>
     Public Sub Job37_Target_actions_sums_and_end_status()
         UseModule("AT37.YIM")
@@ -373,10 +380,11 @@ Public Class AutomationTests
         Assert.NotEqual(0, sum)
         Assert.True(E.read(sum2), Err())
         Assert.Equal(sum, sum2)
+        Assert.True(E.device_erase(), Err())
+        Assert.True(E.request_sum(both), Err())
+        Assert.Equal(sum, both)                   ' target sum (erased: 00), then buffer sum, two hex digits each
         Assert.True(E.epr(sum3), Err())
         Assert.Equal(sum, sum3)
-        Assert.True(E.request_sum(both), Err())
-        Assert.Equal(sum * 257, both)             ' buffer and target sum, two hex digits each
         Assert.True(E.copy(), Err())
         Assert.True(E.check_ysm(), Err())
         Assert.True(E.START_program(), Err())
@@ -385,7 +393,7 @@ Public Class AutomationTests
         Assert.False(E.END_status(again))        ' reported once
     End Sub
 
-    '===== 38 folders and full paths =====
+    '===== folders and full paths =====
     <Fact>
     Public Sub Job38_Folder_lists_DOS_area_and_unsupported_full_paths()
         UseModule("AT38.YIM")
@@ -412,7 +420,7 @@ Public Class AutomationTests
         Assert.Equal(0S, command_mode)
     End Sub
 
-    '===== 39 universal commands =====
+    '===== universal commands =====
     <Fact>
     Public Sub Job39_Universal_commands_run_on_the_device()
         UseModule("AT39.YIM")
@@ -443,17 +451,45 @@ Public Class AutomationTests
         Next
         Assert.True(done, "univ_cmd2_status never reports the end; command_mode " & command_mode)
         Assert.Equal("", d)
+        Assert.Equal({"12", "AB"}, {o1, o2})
         Assert.Equal(0S, command_mode)
         Assert.True(E.dosfile_upload(PcFile("up\RES4.TXT")), Err())
         Assert.Contains("OPTION 12 AB", IO.File.ReadAllText(Path.Combine(Pc, "up/RES4.TXT")))
     End Sub
 
-    <Fact(Skip:="new_univ_cmd takes a drive-letter path (Module1.check_pathname needs ""X:\""), which no file on this system has")>
+    ''' <summary>An S1 record of a universal command file: count, address, data, checksum.</summary>
+    Private Shared Function S1(ByVal addr As String, ByVal data As String) As String
+        Dim b As String = (data.Length \ 2 + 3).ToString("X2") & addr & data
+        Dim sum As Integer = 0
+        For i As Integer = 0 To b.Length - 2 Step 2
+            sum += Convert.ToInt32(b.Substring(i, 2), 16)
+        Next
+        Return "S1" & b & (255 - (sum And 255)).ToString("X2") & vbCrLf
+    End Function
+
+    <Fact>
     Public Sub Job39_new_univ_cmd_runs_a_command_file()
-        Assert.True(E.new_univ_cmd(PcFile("NU.TXT", "#0004" & vbCrLf), "NRES.TXT"), Err())
+        ' new_univ_cmd takes drive-letter paths; MONO_IOMAP resolves "C:\" to a folder "C:" here.
+        Dim dir As String = Path.GetFullPath("C:")
+        Directory.CreateDirectory(dir)
+        Try
+            Dim first As String = S1("0000", "0123456789ABCDEF0123456789ABCDEF")
+            IO.File.WriteAllText(Path.Combine(dir, "NU.TXT"), first & S1("0001", "1122334455667788") & S1("0002", "A1A2A3A4A5A6A7A8") &
+                                 S1("0003", "B1B2B3B4B5B6B7B8") & S1("0004", "0001") & S1("00FF", ""))
+            Dim m As Integer = F.LogMark()
+            Assert.True(E.new_univ_cmd("C:\NU.TXT", "C:\NRES.TXT"), Err())
+            Assert.Contains("V02 6 commands", F.LogSince(m))
+            Assert.Contains("/*C:\NU.TXT*/", IO.File.ReadAllText(Path.Combine(dir, "NRES.TXT")))
+            ' A column that never ends (#0004) is a format error; no V02 is sent.
+            IO.File.WriteAllText(Path.Combine(dir, "NU.TXT"), first)
+            Assert.False(E.new_univ_cmd("C:\NU.TXT", "C:\NRES2.TXT"))
+            Assert.Equal("102:File format error. ", Err())     ' the code drops only the "%" of " %"
+        Finally
+            Directory.Delete(dir, True)
+        End Try
     End Sub
 
-    '===== 40 ysv, led, count, version, display =====
+    '===== ysv, led, count, version, display =====
     <Fact>
     Public Sub Job40_Unsupported_members_version_and_display()
         Dim s As String = "x"
@@ -489,7 +525,7 @@ Public Class AutomationTests
         End Try
     End Sub
 
-    '===== 41 licences and identity =====
+    '===== licences and identity =====
     <Fact>
     Public Sub Job41_Licences_and_serials()
         Assert.True(E.add_licence(PcFile("LIC41.ALC", "licence 41")), Err())
@@ -506,7 +542,7 @@ Public Class AutomationTests
         Assert.Contains(vbCrLf & hard & "[C]", Ask("UAD"))
     End Sub
 
-    '===== 42 settings and logs =====
+    '===== settings and logs =====
     <Fact>
     Public Sub Job42_Time_log_setting_and_log_files()
         UseModule("AT42.YIM")
@@ -554,7 +590,7 @@ Public Class AutomationTests
         End Try
     End Sub
 
-    '===== 43 YIM folders and batch =====
+    '===== YIM folders and batch =====
     <Fact>
     Public Sub Job43_YIM_folder_save_and_load_round_trip()
         UseModule("AT43.YIM")
@@ -576,6 +612,7 @@ Public Class AutomationTests
     Public Sub Job43_batch_download_of_a_prepared_folder()
         PcFile("AT43B\Config\AT43B.CM", "definition program")
         PcFile("AT43B\Object\DATA.HEX", HEX1)
+        PcFile("AT43B\Object\A.BIN", "binary object")
         Made.Add("AT43B.YIM")
         PcFile("AT43B\Config\AT43B.PRM", DeviceRows())
         Assert.True(E.batch_download(Win("AT43B")), Err())

@@ -6,7 +6,7 @@ Imports System.Reflection
 Imports System.Text
 
 ''' <summary>
-''' The file operation jobs of the main window (JOBS.md 14, 18-27): its buttons open the program's
+''' The file operation and log buttons of the main window: they open the program's
 ''' own windows (formFile, formAF200File, formFUNC123, formD_File, the log windows, the tree and
 ''' formFind), which the tests fill and confirm as a user does; message boxes are answered.
 ''' Error paths run the same windows hidden with command_mode &gt; 0, where the path comes from
@@ -297,7 +297,7 @@ Public Class FileOperationTests
                  End Sub)
     End Sub
 
-    '----- job 19: object data download (FUNC 41) and upload (FUNC 42) -----
+    '----- object data download (FUNC 41) and upload (FUNC 42) -----
 
     <Fact>
     Public Sub ObjectData_BinaryHexAndSRecordDownloadsComeBackFromTheUpload()
@@ -318,7 +318,7 @@ Public Class FileOperationTests
         Assert.Equal(0S, command_mode)
     End Sub
 
-    '----- job 23: clear buffer (FUNC_2) and the auto-clear option -----
+    '----- clear buffer (FUNC_2) and the auto-clear option -----
 
     <Fact>
     Public Sub ClearBuffer_EmptiesTheBufferAndForgetsTheCurrentFile()
@@ -367,7 +367,7 @@ Public Class FileOperationTests
         End Try
     End Sub
 
-    '----- job 14: action log -----
+    '----- action log -----
 
     ''' <summary>The log files the device lists (formAF200File.FCA3_Exec, "UCA3").</summary>
     Private Function LogNames() As String()
@@ -475,7 +475,7 @@ Public Class FileOperationTests
         Assert.Empty(LogNames())
     End Sub
 
-    '----- job 20: bundle file download (FUNC 43) and upload (FUNC 44) -----
+    '----- bundle file download (FUNC 43) and upload (FUNC 44) -----
 
     <Fact>
     Public Sub BundleFile_DownloadToTheModuleAndTheControlArea_UploadReturnsTheSameBytes()
@@ -484,16 +484,24 @@ Public Class FileOperationTests
         Dim modData As Byte() = Bytes(3000, 1), ctlData As Byte() = Bytes(1500, 37)
         IO.File.WriteAllBytes(Path.Combine(d, "FOMOD.DAT"), modData)
         IO.File.WriteAllBytes(Path.Combine(d, "FOCTL.DAT"), ctlData)
-        ' Current module: Command4 (Bundle File Download), Command5 (Bundle File Upload).
-        UserDoes(Sub() Click(Remote.Command4),
-                 Sub()
-                     WaitFor(Function() OnFormsGet(Function() File.Visible), "the bundle download window")
-                     Press(Sub()
-                               File.Dir1.Path = d
-                               File.Text1.Text = "FOMOD.DAT"
-                               Click(File.File_RW)
-                           End Sub)
-                 End Sub)
+        ' Current module: Command4 (Bundle File Download), Command5 (Bundle File Upload). From the
+        ' second time on the name is in the module: the window asks first, Cancel sends nothing.
+        For Each a As DialogResult In {DialogResult.None, DialogResult.Cancel, DialogResult.OK}
+            Dim m As Integer = F.LogMark()
+            UserDoes(Sub() Click(Remote.Command4),
+                     Sub()
+                         WaitFor(Function() OnFormsGet(Function() File.Visible), "the bundle download window")
+                         Press(Sub()
+                                   File.Dir1.Path = d
+                                   File.Text1.Text = "FOMOD.DAT"
+                                   Click(File.File_RW)
+                               End Sub)
+                         If a <> DialogResult.None Then Assert.Contains("Over Write ?", Answer(a))
+                         ' After Cancel the window stays for another name; the user closes it.
+                         If a = DialogResult.Cancel Then Press(Sub() Click(File.CANCEL))
+                     End Sub)
+            Assert.Equal(a <> DialogResult.Cancel, F.LogSince(m).Contains("[LAN] U49"))
+        Next
         Assert.Contains("FOMOD.DAT", Items(Remote.PC_file))
         UserDoes(Sub() Click(Remote.Command5),
                  Sub()
@@ -534,7 +542,7 @@ Public Class FileOperationTests
         Assert.False(SI_exec_flg)
     End Sub
 
-    '----- job 21: definition program download (FUNC 45) and upload (FUNC 4B) -----
+    '----- definition program download (FUNC 45) and upload (FUNC 4B) -----
 
     <Fact>
     Public Sub DefinitionProgram_DownloadThenUploadReturnsTheSameBytes()
@@ -564,7 +572,7 @@ Public Class FileOperationTests
         Assert.Equal(data, IO.File.ReadAllBytes(Path.Combine(up, "BACK.CM")))
     End Sub
 
-    '----- job 22: parameter file download (FUNC 61) and upload (FUNC 62) -----
+    '----- parameter file download (FUNC 61) and upload (FUNC 62) -----
 
     Private Sub ParameterUpload(ByVal dir As String, ByVal name As String)
         UserDoes(Sub() Click(Remote.FUNC_62),
@@ -608,7 +616,7 @@ Public Class FileOperationTests
         End Try
     End Sub
 
-    '----- job 18: files of the current YIM folder -----
+    '----- files of the current YIM folder -----
 
     ''' <summary>The activation a window manager gives a window it shows (Xvfb runs none).</summary>
     Private Sub Activated(ByVal fm As Form)
@@ -694,7 +702,7 @@ Public Class FileOperationTests
         Assert.Equal(Sparse(data, BaseAddr() + &H80), Sparse(IO.File.ReadAllBytes(Path.Combine(up, saved)), BaseAddr()))
     End Sub
 
-    '----- job 25: purge one file / all files of the current module, control files -----
+    '----- purge one file / all files of the current module, control files -----
 
     <Fact>
     Public Sub PurgeFile_Command13_PurgesTheChosenFile_PurgeAllEmptiesTheModule()
@@ -737,7 +745,7 @@ Public Class FileOperationTests
         Assert.Empty(Items(Remote.R_list))
     End Sub
 
-    '----- job 26: YIM folders -----
+    '----- YIM folders -----
 
     <Fact>
     Public Sub YimFolders_CreateSelectCopyDelete_ThroughTheFolderButtons()
@@ -837,7 +845,7 @@ Public Class FileOperationTests
         Next
     End Sub
 
-    '----- job 24: batch download of a prepared folder -----
+    '----- batch download of a prepared folder -----
 
     ''' <summary>A batch folder: Config and Object with the given files.</summary>
     Private Shared Function BatchFolder(ByVal name As String, ByVal config As Dictionary(Of String, Byte()), ByVal objects As Dictionary(Of String, Byte())) As String
@@ -860,10 +868,10 @@ Public Class FileOperationTests
         Dim cm As Byte() = Bytes(1200, 13), obj As Byte() = Bytes(64, 17)
         Dim dir As String = BatchFolder("FOBATCH",
             New Dictionary(Of String, Byte()) From {{"FOB.CM", cm}, {"FOB.PRM", IO.File.ReadAllBytes(Path.Combine(d, "FOB.PRM"))}, {"BUN1.TXT", Latin.GetBytes("config bundle")}},
-            New Dictionary(Of String, Byte()) From {{"OBJ1.HEX", Latin.GetBytes(IntelHex(obj, BaseAddr() + &H20))}, {"BUN2.YSM", Latin.GetBytes("object bundle")}})
+            New Dictionary(Of String, Byte()) From {{"OBJ0.BIN", obj}, {"OBJ1.HEX", Latin.GetBytes(IntelHex(obj, BaseAddr() + &H20))}, {"BUN2.YSM", Latin.GetBytes("object bundle")}})
         Assert.Equal("", HiddenFile(Scripted, "Batch_Download", dir))
         Assert.Equal("FOBATCH.YIM", OnFormsGet(Function() Remote.C_module.Text))
-        Assert.Equal({"BUN1.TXT", "BUN2.YSM", "OBJ1.HEX"}, Items(Remote.PC_file).OrderBy(Function(n) n))
+        Assert.Equal({"BUN1.TXT", "BUN2.YSM", "OBJ0.BIN", "OBJ1.HEX"}, Items(Remote.PC_file).OrderBy(Function(n) n))
         Assert.Equal("OBJ1.HEX", OnFormsGet(Function() Remote.C_file.Text))
         ' The definition program reached the module: its upload (FUNC 4B) returns the bytes.
         Assert.Equal("", HiddenFile(Scripted, "FUNC 4B", W(Path.Combine(d, "BACK.CM"))))
@@ -885,7 +893,7 @@ Public Class FileOperationTests
         Assert.DoesNotContain("[LAN] U", F.LogSince(m))
     End Sub
 
-    '----- job 27: SD card tree window and Find -----
+    '----- SD card tree window and Find -----
 
     ''' <summary>Folder nodes, root file nodes and the file nodes under folder f.</summary>
     Private Function Tree(ByVal f As String) As Tuple(Of String(), String(), String())

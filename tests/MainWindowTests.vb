@@ -3,7 +3,7 @@ Imports System.Net.Sockets
 Imports System.Reflection
 
 ''' <summary>
-''' The main window's jobs of issue 9, driven as its user drives them: a button's handler runs on
+''' The main window's buttons and windows, driven as their user drives them: a button's handler runs on
 ''' the forms' thread, the windows and message boxes it opens are filled in and answered there,
 ''' and what the device then holds is read back. Each test runs with the standalone program's
 ''' settings (Para_Rcv_Flag on, Com_flag off, as Module1.Main sets them) and leaves the LAN link up.
@@ -152,7 +152,7 @@ Public Class MainWindowTests
         Finish(job)
     End Sub
 
-    '----- job 2: Communication Check -----
+    '----- Communication Check -----
 
     <Fact>
     Public Sub CommunicationCheckOverLanReadsDeviceAndKeepsAddress()
@@ -219,7 +219,7 @@ Public Class MainWindowTests
         Assert.Equal("", Device(m))
     End Sub
 
-    '----- job 3: the device announces itself -----
+    '----- the device announces itself -----
 
     <Fact>
     Public Sub DeviceAnnouncingItselfIsConnected()
@@ -257,7 +257,7 @@ Public Class MainWindowTests
         End Try
     End Sub
 
-    '----- job 4: communication break -----
+    '----- communication break -----
 
     <Fact>
     Public Sub CommunicationBreakDropsOnlyTheNamedLink()
@@ -271,7 +271,7 @@ Public Class MainWindowTests
         Assert.Equal(1S, Remote.Comm_Err)
     End Sub
 
-    '----- job 5: function time-out setting -----
+    '----- function time-out setting -----
 
     <Fact>
     Public Sub FunctionTimeOutIsSaved()
@@ -295,7 +295,7 @@ Public Class MainWindowTests
         End Try
     End Sub
 
-    '----- job 6: target actions -----
+    '----- target actions -----
 
     <Fact>
     Public Sub TargetActionsRunOnTheDeviceAndShowTheSum()
@@ -329,7 +329,7 @@ Public Class MainWindowTests
         Finish(job)
     End Sub
 
-    '----- job 7: check sum -----
+    '----- check sum -----
 
     <Fact>
     Public Sub CheckSumShowsBufferAndTargetSums()
@@ -338,13 +338,13 @@ Public Class MainWindowTests
         Dim job As IAsyncResult = Start(Remote, "FUNC_93_Click")
         Dim w As formCheck_Sum = Dialog(Of formCheck_Sum)()
         WaitUntil(Function() w.Command1.Enabled AndAlso w.Label4.Text <> "", "the sums")
-        Assert.Equal("0E", w.Label3.Text)
-        Assert.Equal("00", w.Label4.Text)
+        Assert.Equal("00", w.Label3.Text)       ' Target Action Area SUM (erased)
+        Assert.Equal("0E", w.Label4.Text)       ' Buffer Area SUM
         Click(w, "Command1_Click")
         Finish(job)
     End Sub
 
-    '----- job 8: target action parameters and memory configuration -----
+    '----- target action parameters and memory configuration -----
 
     <Fact>
     Public Sub TargetActionParameterIsSetAndReadBack()
@@ -370,6 +370,28 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub AddressBoxesSnapToTheRomBlocksWhenLeft()
+        Dim old() As String = Nothing
+        F.OnForms(Sub()
+                      Remote.SSTab1.SelectedIndex = 1
+                      old = {Remote.F_F0_F.Text, Remote.F_F0_L.Text}
+                      Remote.F_F0_F.Text = "1234"
+                      Remote.F_F0_L.Text = "1234"
+                  End Sub)
+        Try
+            ' The device's layout: one group of 4 KiB blocks from the flash start.
+            Click(Remote, "F_F0_F_Leave")
+            Click(Remote, "F_F0_L_Leave")
+            Assert.Equal({"00001000", "00001FFF"}, {Remote.F_F0_F.Text, Remote.F_F0_L.Text})
+        Finally
+            F.OnForms(Sub()
+                          Remote.F_F0_F.Text = old(0)
+                          Remote.F_F0_L.Text = old(1)
+                      End Sub)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub MemoryConfigurationIsSetThroughTheDevice()
         F.OnForms(Sub() Remote.SSTab1.SelectedIndex = 1)
         Dim job As IAsyncResult = Start(Remote, "cmdShowMemoryConfigurationWindow_Click")
@@ -378,23 +400,20 @@ Public Class MainWindowTests
         Try
             F.OnForms(Sub()
                           w.G_STS(0).Text = w.F_D6_F.Text
-                          w.G_BSZ(0).Text = "00001000"
+                          w.G_BSZ(0).Text = "00002000"
                       End Sub)
             Click(w, "cmdMemoryConfigurationSetParameter_Click")
             Finish(job)
             Assert.Contains("[LAN] U61", Device(m))
-            Assert.Equal("0000000000001000", M_ParaChr.s_erase_block(0))
+            Assert.Equal("0000000000002000", M_ParaChr.s_erase_block(0))
         Finally
             job = Start(Remote, "cmdShowMemoryConfigurationWindow_Click")
             Dialog(Of frmMemoryConfiguration)()
-            F.OnForms(Sub()
-                          w.G_STS(0).Text = ""
-                          w.G_BSZ(0).Text = ""
-                      End Sub)
+            F.OnForms(Sub() w.G_BSZ(0).Text = "00001000")
             Click(w, "cmdMemoryConfigurationSetParameter_Click")
             Finish(job)
         End Try
-        Assert.Equal("0000000000000000", M_ParaChr.s_erase_block(0))
+        Assert.Equal("0000000000001000", M_ParaChr.s_erase_block(0))
     End Sub
 
     <Fact>
@@ -414,11 +433,11 @@ Public Class MainWindowTests
         Click(w, "cmdMemoryConfigurationCancel_Click")
         Finish(job)
         Assert.Equal("", Device(m))
-        Assert.Equal("0000000000000000", M_ParaChr.s_erase_block(0))
+        Assert.Equal("0000000000001000", M_ParaChr.s_erase_block(0))
         F.OnForms(Sub() frmMemConfig.CRTset_MemoryConfiguration())
     End Sub
 
-    '----- job 9: specific parameter tab behind its password -----
+    '----- specific parameter tab behind its password -----
 
     <Fact>
     Public Sub SpecificParameterTabOpensWithPasswordAndSets()
@@ -456,7 +475,7 @@ Public Class MainWindowTests
         Assert.Equal(0S, sstab_p3)
     End Sub
 
-    '----- job 11: licences -----
+    '----- licences -----
 
     <Fact>
     Public Sub LicenceIsAddedReadAndSavedToAText()
@@ -499,7 +518,7 @@ Public Class MainWindowTests
         Assert.Equal("", Device(m))
     End Sub
 
-    '----- job 12: SD card format -----
+    '----- SD card format -----
 
     <Fact>
     Public Sub SdCardFormatClearsTheControlFiles()
@@ -516,7 +535,7 @@ Public Class MainWindowTests
         Assert.Equal(4, Remote.SSTab1.SelectedIndex)
     End Sub
 
-    '----- job 13: device time -----
+    '----- device time -----
 
     ''' <summary>Opens the time window (it reads the device), optionally sets y/m/d h:m, returns what it showed.</summary>
     Private Function TimeWindow(ByVal button As Control, Optional ByVal setTo() As Integer = Nothing) As String
@@ -570,7 +589,7 @@ Public Class MainWindowTests
         End Try
     End Sub
 
-    '----- job 17: service buttons -----
+    '----- service buttons -----
 
     Private Function SerialWindow(ByVal handler As String, ByVal serial As String) As String
         Dim job As IAsyncResult = Start(Remote, handler)
@@ -627,7 +646,7 @@ Public Class MainWindowTests
         Finish(job)
     End Sub
 
-    '----- job 28: 10-key pad -----
+    '----- 10-key pad -----
 
     <Fact>
     Public Sub TenKeyPadSendsKeysAndShowsTheReply()
@@ -646,7 +665,7 @@ Public Class MainWindowTests
         Finish(job)
     End Sub
 
-    '----- job 29: universal command window -----
+    '----- universal command window -----
 
     <Fact>
     Public Sub UniversalCommandReturnsTheDeviceOptions()

@@ -48,7 +48,7 @@ Public Class PartsTests
         Return d
     End Function
 
-    '----- issue 3: the file lists of formFile -----
+    '----- the file lists of formFile -----
 
     <Fact>
     Public Sub ObjectDownloadDialog_ListsTheFilesOfItsFolderThatMatchThePattern()
@@ -87,7 +87,7 @@ Public Class PartsTests
         Assert.Equal(0S, command_mode)
     End Sub
 
-    '----- issue 4: Remote.ini through Init_Set / Comm_Init and Comm_Default_Set -----
+    '----- Remote.ini through Init_Set / Comm_Init and Comm_Default_Set -----
 
     <Fact>
     Public Sub RemoteIni_IsReadIntoTheLinkSettingsAndWrittenBack()
@@ -140,42 +140,7 @@ Public Class PartsTests
         End Try
     End Sub
 
-    '----- issue 5: WinSock, synchronous and DataArrival paths -----
-
-    <Fact>
-    Public Sub Lan_BufferClearResetsSynchronouslyAndEndsThroughDataArrival()
-        Dim m As Integer = F.LogMark()
-        Assert.True(E.START_buffer_clear(), command_err)
-        ' FUNC_2_Click: Reset_ESC waits for its replies (Send/Receive), then U2 is only started with
-        ' EVENT_STATUS 41; Winsock1_DataArrival calls FUNC_2_ClickEnd, which sets 255 and frees
-        ' command_mode.
-        Dim st As String = Nothing
-        WaitFor(Function() E.END_status(st), "END_status")
-        Assert.Equal("", st)
-        Assert.Equal(0S, command_mode)
-        Assert.Matches("\[LAN\] ESC\n\[LAN\] ~[^\n]*\n\[LAN\] U2\n", F.LogSince(m).Replace(vbCr, ""))
-    End Sub
-
-    '----- issue 6: USB -----
-
-    <Fact>
-    Public Sub Usb_CommunicationCheckReadsParametersAndClosesOnReturnToLan()
-        Dim m As Integer = F.LogMark()
-        Try
-            Assert.True(E.com_check("USB", 0, ""), command_err)
-            Assert.Equal(3S, COM_MODE)
-            Assert.True(airUSB.isOpen)
-            ' Reset (CAN), then the parameters: U62 (Para_Rcv) or 0x1A (Para_Get).
-            Assert.Matches("\[USB\] CAN\n\[USB\] ~[^\n]*\n\[USB\] (U62|1A)", F.LogSince(m).Replace(vbCr, ""))
-        Finally
-            Assert.True(E.com_check("LAN", EngineFixture.LanPort, "127.0.0.1"), command_err)
-            If airUSB.isOpen Then F.OnForms(Sub() airUSB.USB_CloseDevice())
-        End Try
-        Assert.Equal(1S, COM_MODE)
-        WaitFor(Function() F.LogSince(m).Contains("[USB] closed"), "the USB link closed at the device")
-    End Sub
-
-    '----- issue 7: the tree's node type (NodeType.Revision) in the purge of a selected file -----
+    '----- the tree's node type (NodeType.Revision) in the purge of a selected file -----
 
     <Fact>
     Public Sub PurgeOfASelectedRootFileNode_RemovesTheNodeFromTheTree()

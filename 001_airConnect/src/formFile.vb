@@ -954,7 +954,7 @@ FileErrorHandler:
         End If
 		 
 		If ret = 1 And command_err = "" Then
-            tbuf2 = UCase(Microsoft.VisualBasic.Right(tbuf, Len(tbuf) - InStrRev(tbuf, "\")))
+            tbuf2 = UCase(Microsoft.VisualBasic.Right(tbuf, Len(tbuf) - InStrRev(Replace(tbuf, "/", "\"), "\")))
 			' Record-format files (mode 1) become the current file directly. Other files are
 			' selected on the controller with "UF6" + name, and only a "[C]" or "[D]" reply
 			' updates the display.
@@ -1022,7 +1022,7 @@ FileErrorHandler:
         tbuf = func4x_filename
         File_ACT = ""
         If command_err = "" Then
-            tbuf2 = UCase(Microsoft.VisualBasic.Right(tbuf, Len(tbuf) - InStrRev(tbuf, "\")))
+            tbuf2 = UCase(Microsoft.VisualBasic.Right(tbuf, Len(tbuf) - InStrRev(Replace(tbuf, "/", "\"), "\")))
             If Check_File_Format(tbuf) <> -1 And Val("&H" & E_ParaChr.e_hard) >= 4485 And (COM_MODE = 1 Or COM_MODE = 3) Then
                 Remote.C_file.Text = UCase(tbuf2)
                 Remote.ToolTip1.SetToolTip(Remote.C_file, UCase(tbuf2))
@@ -1352,6 +1352,7 @@ ErrorHandler1:
                             ret3 = MsgBox("Can not use double byte character to filename." & vbCr & vbCr & Text1.Text, MsgBoxStyle.Critical, "File Save")
                             ret3 = 2
                         End If
+                        data2 = Text1.Text
                         For j = 1 To Remote.PC_file.Items.Count
                             tbuf = VB6.GetItemString(Remote.PC_file, j - 1)
                             If UCase(tbuf) = UCase(data2) Then
@@ -2757,7 +2758,7 @@ ErrorHandler:
     ''' <summary>
     ''' Checks the project folder and returns its parts. strfoldername is the upper-cased last path
     ''' part; strCMFilepath and strPRMFilepath are the single .CM and .PRM in Config. Objects and
-    ''' bundles come back as sorted arrays of full upper-case paths. The codes 160 to 165 tell which
+    ''' bundles come back as sorted arrays of full paths. The codes 160 to 165 tell which
     ''' rule failed.
     ''' </summary>
     Private Function Batch_Download_before_check(ByVal strfolderpath As String, ByRef strfoldername As String, ByRef strCMFilepath As String, ByRef strPRMFilepath As String, ByRef strObjectFilepath() As String, ByRef strBundleFilepath() As String) As String

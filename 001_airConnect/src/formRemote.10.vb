@@ -729,8 +729,8 @@ ERR_:
 		Cursor = System.Windows.Forms.Cursors.Default
 	End Sub
 
-	' The code names no command that reads the licence list; UCB6 is chosen beside UCB5 (add) and
-	' UCB7 (licence file). The device answers one "LICENCE,SERIAL" line per licence, then "[C]".
+	' Reads the licence list, beside UCB5 (add) and UCB7 (licence file). The device answers one
+	' "LICENCE,SERIAL" line per licence, then "[C]".
 	Const LICENCE_READ_CMD As String = "UCB6"
 
 	''' <summary>

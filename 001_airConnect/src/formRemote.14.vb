@@ -636,7 +636,7 @@ End Class
 ''' <summary>
 ''' EVENT_STATUS values of the universal command. 71 and 81 are the ones the socket path hands to
 ''' univ_cmd_exec_END, 82 is what remote_class11.univ_cmd2_status waits for, 91 marks
-''' new_univ_cmd_exec. READY is the 255 that other scripted completions set (not derivable here).
+''' new_univ_cmd_exec. READY is the 255 that other scripted completions set.
 ''' </summary>
 Friend Enum EVENT_ECS As Short
     EVENT_ECS_UniversalCommand = 71

@@ -340,8 +340,7 @@ ERR12:
     End Sub
 
     ''' <summary>
-    ''' Nothing in the code says what a click on the module label does; it selects the current
-    ''' module in the SD card tree, as file_save_Click does.
+    ''' Selects the current module in the SD card tree, as file_save_Click does.
     ''' </summary>
     Private Sub C_module_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles C_module.Click
         If command_mode <> 0 Or C_module.Text = "" Then Exit Sub

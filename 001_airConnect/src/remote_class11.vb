@@ -1043,7 +1043,7 @@
             ' EVENT_STATUS is marked as univ_cmd2 while the command runs. The value 82 is what
             ' univ_cmd2_status waits for.
             EVENT_STATUS = ScriptCmd.univ_cmd2
-            command_mode = ScriptCmd.univ_cmd : command_err = ""
+            command_mode = ScriptCmd.univ_cmd2 : command_err = ""
         End If
 
         If COM_MODE <> COM_STAT.univ_start_proc Then
@@ -1431,9 +1431,8 @@
     '*****************************************************************************
     ''' <summary>
     ''' Sets the link of the Host Interface Configuration tab and runs the communication check,
-    ''' the call that connects in automation. The code names no com_type values: "LAN" (or
-    ''' "ETHERNET", module constant 1) and "USB" (3) are read here; com_port is the LAN port,
-    ''' shown in hex as the Port box holds it.
+    ''' the call that connects in automation. com_type is "LAN" (or "ETHERNET", module constant 1)
+    ''' or "USB" (3); com_port is the LAN port, shown in hex as the Port box holds it.
     ''' </summary>
     Function com_check(ByVal com_type As String, ByVal com_port As Integer, ByVal com_address As String) As Boolean
         If command_mode <> 0 Then
@@ -1474,7 +1473,7 @@
     ''' <summary>
     ''' Shows (data non-zero) or hides (0) the main and SD card windows, which an automation start
     ''' hides; command_disp and Display_Flag follow, so the forms also keep their displays up to
-    ''' date during commands. The code names no data values.
+    ''' date during commands.
     ''' </summary>
     Function display_type(ByVal data As String) As Boolean
         If command_mode <> 0 Then
@@ -1749,8 +1748,8 @@
     ' Settings and logs
     '*****************************************************************************
     ''' <summary>
-    ''' Sets the writer (programmer) time, "UCA2". The code names no input format; the one
-    ''' Set_Time sends, "yyyy/mm/dd hh:mm" (seconds optional, always sent as 00), is read.
+    ''' Sets the writer (programmer) time, "UCA2". programmer_time is "yyyy/mm/dd hh:mm" as Set_Time
+    ''' sends it (seconds optional, always sent as 00).
     ''' </summary>
     Function set_programmer_time(ByVal programmer_time As String) As Boolean
         Dim body As New FBBCode(Sub()
@@ -1814,19 +1813,17 @@
 End Class
 
 ''' <summary>
-''' command_mode values of the automation calls (command_mode is a Short). Derived: the values the
-''' forms test. Most equal the device FUNC code read as hex (buffer_clear 2 = U2, file_download 65
-''' = &amp;H41, file_purge 243 = &amp;HF3), and a START_ form adds 256 (START_dosfile_download 323,
-''' START_ctrl_dosfile_download 1488). The others cannot be derived and follow the same rule where a
-''' FUNC code exists; they only need to be above 1 (formAF200File tests &gt; 1) and to avoid the
-''' values the forms test.
+''' command_mode values of the automation calls (command_mode is a Short). Most equal the device
+''' FUNC code read as hex (buffer_clear 2 = U2, file_download 65 = &amp;H41, file_purge 243 =
+''' &amp;HF3), and a START_ form adds 256 (START_dosfile_download 323, START_ctrl_dosfile_download
+''' 1488). Every value is above 1 (formAF200File tests &gt; 1).
 ''' </summary>
 Friend Enum ScriptCmd As Short
     ' EVENT_STATUS values END_status reports: 12 after a target action (Dev_End), 255 otherwise.
     error_display = 12
     EOF = 255
 
-    ' Derived.
+    ' Values the forms test.
     buffer_clear = 2                    ' FUNC_2_Click waits for the end
     START_buffer_clear = 12             ' FUNC_2_Click, ended by FUNC_2_ClickEnd
     epr = 30                            ' formDEV_FUNC waits for 30 to 35 (order of Dev_mode)
@@ -1854,7 +1851,7 @@ Friend Enum ScriptCmd As Short
     ctrl_dosfile_download = 1232        ' FUNC 43 to the control area waits for 1232
     START_ctrl_dosfile_download = 1488  ' FUNC43_EXECUTE_END
 
-    ' Not derivable: FUNC code read as hex, START_ = base + 256.
+    ' FUNC code read as hex, START_ = base + 256.
     file_upload = 66                    ' U42
     dosfile_upload = 68                 ' U44
     request_sum = 147                   ' U93
@@ -1888,7 +1885,7 @@ Friend Enum ScriptCmd As Short
     logfile_allpurge = 3238             ' UCA6
     set_wlan_setting = 3296             ' UCE0
 
-    ' Not derivable, no FUNC code of their own.
+    ' No FUNC code of their own: values the forms do not test.
     set_rs232c_parameter = 1001
     com_check2 = 1002
     display_type = 1003

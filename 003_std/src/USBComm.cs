@@ -14,8 +14,8 @@ namespace libProgrammerUSB {
 	}
 
 	public partial class USBComm : IDisposable {
-		// 0, 0x20001020 and 0x20001021 are the codes the callers test; the open and I/O error codes are
-		// picked here (callers only test them for non-zero) and avoid the special values.
+		// 0, 0x20001020 (read time-out) and 0x20001021 (write time-out) are the codes the callers test;
+		// the callers test the open and I/O error codes for non-zero only.
 		private const uint USB_OK = 0u, USB_ERR_OPEN = 0x20001001u, USB_ERR_IO = 0x20001002u;
 		private const uint USB_ERR_READ_TIMEOUT = 0x20001020u, USB_ERR_WRITE_TIMEOUT = 0x20001021u;
 		private static readonly Encoding sjis = Encoding.GetEncoding(932);

@@ -1,8 +1,7 @@
 ' Stands in for the flash-programmer device (not here): its state (SD card with YIM folders and
 ' control files, parameter rows, current module and file) and its key-echo terminal, one Device per
-' LAN or USB connection. Byte formats are the ones the program's code reads and writes
-' (notes/comm-and-device-protocol.md, section 3). Target actions, time, logs, licences, WLAN,
-' serials and universal commands are in DeviceFunctions.vb.
+' LAN or USB connection. Byte formats are the ones the program's code reads and writes. Target
+' actions, time, logs, licences, WLAN, serials and universal commands are in DeviceFunctions.vb.
 Imports System.Collections.Generic
 Imports System.Globalization
 Imports System.IO
@@ -380,6 +379,7 @@ Partial Friend Class Device
         p = Put(p, 48, "000800000008000001000000")  ' card buffer, target buffer, card size
         p = Put(p, 248, "00007FFF")                 ' s_mcu_last
         p = Put(p, 592, "00007FFF")                 ' s_out_last (s_out_first 0)
+        p = Put(p, 800, "0000000000001000")         ' one ROM block group: offset 0, 4 KiB blocks
         Return Put(p, 772, "0050")                  ' host data format (50 Intel HEX, 60 S-record)
     End Function
 
@@ -506,16 +506,16 @@ Partial Friend Class Device
         Reply("[C]")
     End Sub
 
-    '----- commands (issue 11); the rest is Exec12 in DeviceFunctions.vb -----
+    '----- commands: parameters, SD card, modules and files here; the rest is ExecFunction in DeviceFunctions.vb -----
     Private Sub Exec()
         Dim code As String = Cmd, a As String = Arg
         Clear()
         Cmd = code
         Log(code & If(a <> "", " " & a, ""))
-        If Not Exec11(code, a) AndAlso Not Exec12(code, a) Then Fail("200:COMMAND ERROR")
+        If Not ExecSdCard(code, a) AndAlso Not ExecFunction(code, a) Then Fail("200:COMMAND ERROR")
     End Sub
 
-    Private Function Exec11(ByVal code As String, ByVal a As String) As Boolean
+    Private Function ExecSdCard(ByVal code As String, ByVal a As String) As Boolean
         Dim m As YimFolder = Cur()
         Select Case code
             Case "U62"
@@ -833,7 +833,7 @@ Partial Friend Class Device
             Case "U49" : Cur().Files(UpName) = f
             Case "U46" : Cur().Sys("CM.SYS") = f
             Case "U4D2" : RootFiles(UpName) = f
-            Case Else : Stored12(f)
+            Case Else : StoredLicenceOrFirmware(f)
         End Select
         Reply("[C]")
     End Sub

@@ -15,7 +15,7 @@ Partial Friend Class Device
     Shared SdSerial As String = "SD00000001"
     Shared HardVersion As String = "1.00"
     Shared Firmware As String = ""
-    Shared Wlan As String = "WID_BSS_TYPE 'BSS-STA'" & vbCrLf & "WID_CURRENT_CHANNEL '1'" & vbCrLf & "WID_11I_MODE 'NONE'" & vbCrLf &
+    Shared Wlan As String = "WID_BSS_TYPE 'BSS-STA'" & vbCrLf & "WID_CURRENT_CHANNEL '01'" & vbCrLf & "WID_11I_MODE 'NONE'" & vbCrLf &
         "WID_WEP_KEY_VALUE ''" & vbCrLf & "WID_11I_PSK ''" & vbCrLf & "WID_SSID 'AIRDEVICE'" & vbCrLf
     Shared IpHex As String = "7F000001FF0000007F0000011F90"   ' address, mask, gateway, port (UEC)
     Dim ActPos As Integer
@@ -37,14 +37,14 @@ Partial Friend Class Device
         Return If(DiffMin >= 0, "80", "00") & (d \ 60).ToString("00") & (d Mod 60).ToString("00")
     End Function
 
-    Private Function Exec12(ByVal code As String, ByVal a As String) As Boolean
+    Private Function ExecFunction(ByVal code As String, ByVal a As String) As Boolean
         Select Case code
             Case "VF", "V8", "VC", "VE", "V9", "VD"
                 Action(code)
             Case "U93"
                 Target = Fit(Target)
                 Dim w As Integer = If(SumMode() = 0, 2, 4)
-                Reply(SumText(Buf(), w) & SumText(Target, w) & "[C]")
+                Reply(SumText(Target, w) & SumText(Buf(), w) & "[C]")
             Case "U98"
                 If Cur() Is NoModule Then Fail("203:MODULE NOT SELECTED") Else Reply("[C]")
             Case "UCA0"
@@ -260,7 +260,7 @@ Partial Friend Class Device
     End Sub
 
     '----- licences, firmware and hard version files -----
-    Private Sub Stored12(ByVal f As SdFile)
+    Private Sub StoredLicenceOrFirmware(ByVal f As SdFile)
         If Cmd = "UCB7" AndAlso Not f.Name.EndsWith(".ALC") Then
             Firmware = f.Name
         ElseIf Not Licences.Contains(Path.GetFileNameWithoutExtension(f.Name)) Then
