@@ -475,6 +475,25 @@ Public Class MainWindowTests
         Assert.Equal(0S, sstab_p3)
     End Sub
 
+    '----- WLAN settings -----
+
+    <Fact>
+    Public Sub WlanWindowOpensBehindItsPasswordAndShowsTheDeviceSettings()
+        Assert.True(E.com_check("USB", 0, ""), command_err)
+        blnWlanPasswordSuccess = False
+        Dim m As Integer = F.LogMark()
+        Dim job As IAsyncResult = Start(Remote, "cmdWLAN_ShowWlanSettingWindow_Click")
+        Dim p As formpasswd = Dialog(Of formpasswd)()
+        F.OnForms(Sub() p.txtPassword.Text = "AF200")
+        Click(p, "cmdOK_Click")
+        Dim w As frmWLANsettings = Dialog(Of frmWLANsettings)()
+        WaitUntil(Function() w.txtWLAN_Port.Text <> "", "the device's settings")     ' read last (UEC)
+        Assert.Contains("[USB] UCE1", Device(m))
+        Assert.Equal({"AIRDEVICE", "01"}, {w.txtWLAN_SSID.Text, w.cmbWLAN_Channel.Text})
+        Click(w, "cmdWLAN_Cancel_Click")
+        Finish(job)
+    End Sub
+
     '----- licences -----
 
     <Fact>
