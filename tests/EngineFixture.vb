@@ -24,17 +24,7 @@ Public Class EngineFixture
             Registry.LocalMachine.CreateSubKey(key).SetValue("ExePath", Folder)
         Next
         Environment.SetEnvironmentVariable("AIRCONNECT_USB_PORT", CStr(UsbPort))
-        Dim info As New ProcessStartInfo("mono", "airDevice.exe --lan " & LanPort & " --usb " & UsbPort)
-        info.UseShellExecute = False
-        info.RedirectStandardOutput = True
-        info.WorkingDirectory = Folder
-        Device = Process.Start(info)
-        AddHandler Device.OutputDataReceived, Sub(s, e)
-                                                  SyncLock DeviceLog
-                                                      DeviceLog.AppendLine(e.Data)
-                                                  End SyncLock
-                                              End Sub
-        Device.BeginOutputReadLine()
+        Device = StartDevice("--lan " & LanPort & " --usb " & UsbPort, DeviceLog)
         WaitForPort(LanPort)
         Engine = New airConnect.remote_class11()
         If Not Engine.com_check("LAN", LanPort, "127.0.0.1") Then
@@ -42,6 +32,22 @@ Public Class EngineFixture
             Assert.Fail(airConnect.command_err)
         End If
     End Sub
+
+    ''' <summary>Starts the device stand-in with args; the lines it prints go to log.</summary>
+    Public Function StartDevice(ByVal args As String, ByVal log As Text.StringBuilder) As Process
+        Dim info As New ProcessStartInfo("mono", "airDevice.exe " & args)
+        info.UseShellExecute = False
+        info.RedirectStandardOutput = True
+        info.WorkingDirectory = Folder
+        Dim p As Process = Process.Start(info)
+        AddHandler p.OutputDataReceived, Sub(s, e)
+                                             SyncLock log
+                                                 log.AppendLine(e.Data)
+                                             End SyncLock
+                                         End Sub
+        p.BeginOutputReadLine()
+        Return p
+    End Function
 
     ' Below &H8000: the program reads the port back with Val("&H" & Port.Text), which makes 8000-FFFF
     ' negative, and the system's own free ports lie above it.

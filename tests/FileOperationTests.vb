@@ -271,29 +271,20 @@ Public Class FileOperationTests
         Return OnFormsGet(Function() CLng("&H" & M_ParaChr.s_mcu_first) + CLng("&H" & M_ParaChr.s_out_first))
     End Function
 
-    ''' <summary>FUNC_41 (Object Data Download): the window, its folder and file, OK.</summary>
-    Private Sub ObjectDownload(ByVal dir As String, ByVal name As String)
-        UserDoes(Sub() Click(Remote.FUNC_41),
+    ''' <summary>
+    ''' A button that opens formFile (downloads and uploads of the file operation tab): the window,
+    ''' its folder and file name, OK; after, if given, works what OK opens.
+    ''' </summary>
+    Private Sub FileWindow(ByVal button As Control, ByVal dir As String, ByVal name As String, Optional ByVal after As Action = Nothing)
+        UserDoes(Sub() Click(button),
                  Sub()
-                     WaitFor(Function() OnFormsGet(Function() File.Visible), "the object download window")
+                     WaitFor(Function() OnFormsGet(Function() File.Visible), "the file window of " & button.Name)
                      Press(Sub()
                                File.Dir1.Path = dir
                                File.Text1.Text = name
                                Click(File.File_RW)
                            End Sub)
-                 End Sub)
-    End Sub
-
-    ''' <summary>FUNC_42 (Object Data Upload) into dir\name.</summary>
-    Private Sub ObjectUpload(ByVal dir As String, ByVal name As String)
-        UserDoes(Sub() Click(Remote.FUNC_42),
-                 Sub()
-                     WaitFor(Function() OnFormsGet(Function() File.Visible), "the object upload window")
-                     Press(Sub()
-                               File.Dir1.Path = dir
-                               File.Text1.Text = name
-                               Click(File.File_RW)
-                           End Sub)
+                     If after IsNot Nothing Then after()
                  End Sub)
     End Sub
 
@@ -309,10 +300,10 @@ Public Class FileOperationTests
         IO.File.WriteAllText(Path.Combine(d, "OBJ.HEX"), IntelHex(data, b + &H100))
         IO.File.WriteAllText(Path.Combine(d, "OBJ.MOT"), SRecords(data, b + &H300))
         For Each c As Tuple(Of String, Long) In {Tuple.Create("OBJ.BIN", b), Tuple.Create("OBJ.HEX", b + &H100), Tuple.Create("OBJ.MOT", b + &H300)}
-            ObjectDownload(d, c.Item1)
+            FileWindow(Remote.FUNC_41, d, c.Item1)
             Assert.Equal(c.Item1, OnFormsGet(Function() Remote.C_file.Text))
             If IO.File.Exists(Path.Combine(d, "UP.HEX")) Then IO.File.Delete(Path.Combine(d, "UP.HEX"))
-            ObjectUpload(d, "UP.HEX")
+            FileWindow(Remote.FUNC_42, d, "UP.HEX")
             Assert.Equal(Sparse(data, c.Item2), ParseHex(IO.File.ReadAllText(Path.Combine(d, "UP.HEX"))))
         Next
         Assert.Equal(0S, command_mode)
@@ -325,7 +316,7 @@ Public Class FileOperationTests
         UseModule("FOCLR.YIM")
         Dim d As String = TempDir("clr")
         IO.File.WriteAllText(Path.Combine(d, "CLR.HEX"), IntelHex(Bytes(64, 3), BaseAddr()))
-        ObjectDownload(d, "CLR.HEX")
+        FileWindow(Remote.FUNC_41, d, "CLR.HEX")
         Assert.Equal("CLR.HEX", OnFormsGet(Function() Remote.C_file.Text))
         Dim m As Integer = F.LogMark()
         UserDoes(Sub() Click(Remote.FUNC_2),
@@ -334,7 +325,7 @@ Public Class FileOperationTests
         WaitFor(Function() command_mode = 0, "the end of the clear")
         Assert.Contains("[LAN] U2", F.LogSince(m))
         Assert.Equal("", OnFormsGet(Function() Remote.C_file.Text))
-        ObjectUpload(d, "UP.HEX")
+        FileWindow(Remote.FUNC_42, d, "UP.HEX")
         Assert.Empty(ParseHex(IO.File.ReadAllText(Path.Combine(d, "UP.HEX"))))
     End Sub
 
@@ -348,7 +339,7 @@ Public Class FileOperationTests
             For Each auto As Boolean In {True, False}
                 OnForms(Sub() Remote.chkAutoClearBuffer.Checked = auto)
                 Dim m As Integer = F.LogMark()
-                ObjectDownload(d, "AUTO.HEX")
+                FileWindow(Remote.FUNC_41, d, "AUTO.HEX")
                 Dim log As String = F.LogSince(m)
                 Assert.Contains("[LAN] U48", log)
                 If auto Then
@@ -488,18 +479,12 @@ Public Class FileOperationTests
         ' second time on the name is in the module: the window asks first, Cancel sends nothing.
         For Each a As DialogResult In {DialogResult.None, DialogResult.Cancel, DialogResult.OK}
             Dim m As Integer = F.LogMark()
-            UserDoes(Sub() Click(Remote.Command4),
-                     Sub()
-                         WaitFor(Function() OnFormsGet(Function() File.Visible), "the bundle download window")
-                         Press(Sub()
-                                   File.Dir1.Path = d
-                                   File.Text1.Text = "FOMOD.DAT"
-                                   Click(File.File_RW)
-                               End Sub)
-                         If a <> DialogResult.None Then Assert.Contains("Over Write ?", Answer(a))
-                         ' After Cancel the window stays for another name; the user closes it.
-                         If a = DialogResult.Cancel Then Press(Sub() Click(File.CANCEL))
-                     End Sub)
+            FileWindow(Remote.Command4, d, "FOMOD.DAT",
+                       Sub()
+                           If a <> DialogResult.None Then Assert.Contains("Over Write ?", Answer(a))
+                           ' After Cancel the window stays for another name; the user closes it.
+                           If a = DialogResult.Cancel Then Press(Sub() Click(File.CANCEL))
+                       End Sub)
             Assert.Equal(a <> DialogResult.Cancel, F.LogSince(m).Contains("[LAN] U49"))
         Next
         Assert.Contains("FOMOD.DAT", Items(Remote.PC_file))
@@ -550,46 +535,18 @@ Public Class FileOperationTests
         Dim d As String = TempDir("def"), up As String = TempDir("defup")
         Dim data As Byte() = Bytes(2500, 11)
         IO.File.WriteAllBytes(Path.Combine(d, "FODEF.CM"), data)
-        UserDoes(Sub() Click(Remote.Command6),
-                 Sub()
-                     WaitFor(Function() OnFormsGet(Function() File.Visible), "the definition program download window")
-                     Press(Sub()
-                               File.Dir1.Path = d
-                               File.Text1.Text = "FODEF.CM"
-                               Click(File.File_RW)
-                           End Sub)
-                 End Sub)
+        FileWindow(Remote.Command6, d, "FODEF.CM")
         ' Upload: a name without .CM gets it (formAF200File, "U4C").
-        UserDoes(Sub() Click(Remote.Command10),
-                 Sub()
-                     WaitFor(Function() OnFormsGet(Function() File.Visible), "the definition program upload window")
-                     Press(Sub()
-                               File.Dir1.Path = up
-                               File.Text1.Text = "BACK"
-                               Click(File.File_RW)
-                           End Sub)
-                 End Sub)
+        FileWindow(Remote.Command10, up, "BACK")
         Assert.Equal(data, IO.File.ReadAllBytes(Path.Combine(up, "BACK.CM")))
     End Sub
 
     '----- parameter file download (FUNC 61) and upload (FUNC 62) -----
 
-    Private Sub ParameterUpload(ByVal dir As String, ByVal name As String)
-        UserDoes(Sub() Click(Remote.FUNC_62),
-                 Sub()
-                     WaitFor(Function() OnFormsGet(Function() File.Visible), "the parameter upload window")
-                     Press(Sub()
-                               File.Dir1.Path = dir
-                               File.Text1.Text = name
-                               Click(File.File_RW)
-                           End Sub)
-                 End Sub)
-    End Sub
-
     <Fact>
     Public Sub ParameterFile_UploadChangeDownloadUpload_RoundTrip()
         Dim d As String = TempDir("prm")
-        ParameterUpload(d, "FOPAR1.PRM")
+        FileWindow(Remote.FUNC_62, d, "FOPAR1.PRM")
         Dim a As Byte() = IO.File.ReadAllBytes(Path.Combine(d, "FOPAR1.PRM"))
         Assert.Equal(64 * 68, a.Length)
         ' Record 5 (row 4 of U62), hex characters 36-63: s_mp_no, 14 bytes; new checksum.
@@ -600,16 +557,8 @@ Public Class FileOperationTests
         Latin.GetBytes(row & ((256 - (s And 255)) And 255).ToString("X2")).CopyTo(b, 4 * 68)
         IO.File.WriteAllBytes(Path.Combine(d, "FOPAR2.PRM"), b)
         Try
-            UserDoes(Sub() Click(Remote.FUNC_61),
-                     Sub()
-                         WaitFor(Function() OnFormsGet(Function() File.Visible), "the parameter download window")
-                         Press(Sub()
-                                   File.Dir1.Path = d
-                                   File.Text1.Text = "FOPAR2.PRM"
-                                   Click(File.File_RW)
-                               End Sub)
-                     End Sub)
-            ParameterUpload(d, "FOPAR3.PRM")
+            FileWindow(Remote.FUNC_61, d, "FOPAR2.PRM")
+            FileWindow(Remote.FUNC_62, d, "FOPAR3.PRM")
             Assert.Equal(b, IO.File.ReadAllBytes(Path.Combine(d, "FOPAR3.PRM")))
         Finally
             Assert.Equal("", HiddenFile(97, "FUNC 61", W(Path.Combine(d, "FOPAR1.PRM"))))

@@ -230,17 +230,7 @@ Public Class MainWindowTests
         Try
             winsock2_num = EngineFixture.FreePort()
             F.OnForms(Sub() Assert.True(Remote.comm_break_exec(Remote.cmbAddress.Text)))
-            Dim info As New ProcessStartInfo("mono", "airDevice.exe --lan " & lan2 & " --usb " & EngineFixture.FreePort() & " --announce 127.0.0.1:" & winsock2_num)
-            info.UseShellExecute = False
-            info.RedirectStandardOutput = True
-            info.WorkingDirectory = F.Folder
-            dev2 = Process.Start(info)
-            AddHandler dev2.OutputDataReceived, Sub(s, e)
-                                                    SyncLock out2
-                                                        out2.AppendLine(e.Data)
-                                                    End SyncLock
-                                                End Sub
-            dev2.BeginOutputReadLine()
+            dev2 = F.StartDevice("--lan " & lan2 & " --usb " & EngineFixture.FreePort() & " --announce 127.0.0.1:" & winsock2_num, out2)
             WaitUntil(Function() Remote.Comm_Err = 0 AndAlso Remote.Port.Text = Hex(lan2), "the announced link")
             Assert.Equal("127.0.0.1", Remote.cmbAddress.Text)
             Threading.Thread.Sleep(300)
