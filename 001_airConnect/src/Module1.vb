@@ -506,6 +506,7 @@ Prog_Err:
             iRes = airUSB.USB_SendData(data, i, iSent)
 
             If iRes <> 0 Then
+                Remote.Timer3.Enabled = False
                 Send = False
                 Exit Function
             End If
@@ -901,6 +902,7 @@ Prog_Err:
         ' below. The fixed fallback string is used only when the value is not binary or has an odd
         ' byte count.
         registryvalue = registryKey.GetValue("PASS", pwd)
+        registryKey.Close()
         If TypeOf (registryvalue) Is Byte() Then
             datas = registryvalue
         Else
@@ -955,8 +957,11 @@ Prog_Err:
             Catch ex As Exception
                 SetWlanWindowPassword = False
                 Exit Function
+            Finally
+                registryKey.Close()
             End Try
         Else
+            registryKey.Close()
             Return False
         End If
         Return True
@@ -981,6 +986,7 @@ Prog_Err:
         ReDim defaultStrings(-1)
 
         registryvalue = RegistryKey.GetValue("MEMO", defaultStrings)
+        RegistryKey.Close()
         If TypeOf (registryvalue) Is String() Then
             datas = registryvalue
         Else
@@ -1009,6 +1015,8 @@ Prog_Err:
         Catch ex As Exception
             SetMemo = False
             Exit Function
+        Finally
+            RegistryKey.Close()
         End Try
         Return True
     End Function
@@ -1052,7 +1060,7 @@ Prog_Err:
         Dim numID, numHigh, numLow As UInt32
         Dim strRes As String
 
-        If Module1.checkHexString(strID) Then
+        If strID.Length > 0 AndAlso Module1.checkHexString(strID) Then
             numID = CUInt("&H" & strID)
             numHigh = (numID And &H3FFFF) << 11
             numLow = (numID >> 18) And &H7FF
