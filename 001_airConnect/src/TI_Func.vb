@@ -58,7 +58,7 @@ err_rtn:
 
         Call BufferClear(COM_MODE)
 
-        If Send(COM_MODE, full_path & CR) = 1 Then
+        If Send(COM_MODE, full_path & CR) = False Then
             Remote.Reset_ESC()
             GoTo err_rtn
         End If
