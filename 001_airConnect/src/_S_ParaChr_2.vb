@@ -69,8 +69,8 @@ Public Class _S_ParaChr_2
         End Set
     End Property
 
-    Public Function Clone() As _E_ParaChr
-        Dim newP As New _E_ParaChr()
+    Public Function Clone() As _S_ParaChr_2
+        Dim newP As New _S_ParaChr_2()
         Me.CopyTo(newP)
         Return newP
     End Function
@@ -78,7 +78,7 @@ Public Class _S_ParaChr_2
         MyBase.Clear()
     End Sub
 
-    Public Sub CopyTo(ByRef obj As _E_ParaChr)
+    Public Sub CopyTo(ByRef obj As _S_ParaChr_2)
         obj.SetData(Me._buf)
     End Sub
 
