@@ -21,8 +21,8 @@ Public Class clsByte
     End Property
 
     Public Function Clone() As clsByte
-        Dim obj As New clsByte
-        Call Me.CopyTo(obj)
+        Dim obj As clsByte = CType(Me.MemberwiseClone(), clsByte)
+        obj._buf = CType(_buf.Clone(), Byte())
         Return obj
     End Function
 
