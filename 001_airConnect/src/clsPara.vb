@@ -88,7 +88,7 @@ Public Class _E_ParaAll : Inherits clsByte
         _siz(items.Para66_array) = 1292
         '----- <最終アイテム処理> -----
         MyBase.Init(items.max)
-        _siz(items.ParaAll) = 1227
+        _siz(items.ParaAll) = 1292
         ' This is the per-element length used by the indexed Para66(index) property, so 68 * 19 =
         ' 1292 matches Para66_array.
         _siz(items.Para66) = 68
@@ -402,7 +402,7 @@ Public Class _E_ParaChr : Inherits clsByte
         '----- <最終アイテム処理> -----
         MyBase.Init(items.max)
         ' This is assigned after Init(items.max), so it does not take part in that call.
-        _siz(items.ParaAll) = 1152
+        _siz(items.ParaAll) = 1600
 
     End Sub
 
