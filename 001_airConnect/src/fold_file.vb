@@ -106,7 +106,7 @@ Module fold_file
                 N_NOD.EnsureVisible()
             End If
         Else
-            For CntK = 0 To P_NOD.Nodes.Count
+            For CntK = 0 To P_NOD.Nodes.Count - 1
                 N_NOD = P_NOD.Nodes(CntK)
                 N_NOD.EnsureVisible()
             Next CntK
