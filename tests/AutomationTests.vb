@@ -606,6 +606,10 @@ Public Class AutomationTests
         Assert.Equal(Bytes("B43.TXT"), Bytes("up/B43.TXT"))
         Assert.False(E.YIM_folder_save("AT43.YIM", Win("nowhere")))
         Assert.Equal("123:Folder Path Error", Err())
+        ' A failed save into a folder that was already there keeps the folder and its files.
+        PcFile("save\AT43NONE.YIM\KEEP.TXT", "kept")
+        Assert.False(E.YIM_folder_save("AT43NONE.YIM", Win("save")))
+        Assert.Equal("kept", IO.File.ReadAllText(Path.Combine(Pc, "save/AT43NONE.YIM/KEEP.TXT")))
     End Sub
 
     <Fact>

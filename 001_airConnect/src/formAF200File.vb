@@ -74,6 +74,7 @@ Friend Class formAF200File
         Dim intSumData As Integer
         Dim intChunk As Integer
         Dim intRecvCnt As Integer
+        Dim intPrefix As Integer
         Dim intFilepoint As Integer
         Dim strRseq_Str As String
         Dim strRseq2_Str As String
@@ -177,7 +178,7 @@ Friend Class formAF200File
         '	チュートリアル（モジュール)チェック
         If (Remote.C_module.Text = "") And (SI_exec_flg = False) And Not (File_ACT = "FUNC CA4") Then
             'チュートリアル（モジュール）がない
-            If (command_mode) Then
+            If (command_mode > 0) Then
                 command_err = "200:Current Module Undefined."
             Else
                 MsgBox("200:Current Module Undefined", MsgBoxStyle.Critical, "ERROR")
@@ -407,7 +408,8 @@ Friend Class formAF200File
                             intChk = 0
 
                             ''file data read
-                            If intRecvCnt >= intDatasize * 2 + 4 Then
+                            intPrefix = Len(strData_Check_Str2) - intRecvCnt
+                            If Len(strData_Check_Str2) >= intDatasize * 2 + 4 Then
 
                                 intflg = intflg + 1 '次のモードへ
                                 For cnt = 1 To intDatasize - 1
@@ -455,10 +457,14 @@ Friend Class formAF200File
 
                                 intRseq_Filesize = Val(strFilename) + 3
 
-                                If intRecvCnt > intDatasize * 2 + 4 Then
-                                    intFilepoint = intRecvCnt - (intDatasize * 2 + 4)
-                                    For cnt = intDatasize * 2 + 4 To intRecvCnt - 1
-                                        FilePut(1, buff(cnt))
+                                If Len(strData_Check_Str2) > intDatasize * 2 + 4 Then
+                                    intFilepoint = Len(strData_Check_Str2) - (intDatasize * 2 + 4)
+                                    For cnt = intDatasize * 2 + 4 To Len(strData_Check_Str2) - 1
+                                        If cnt < intPrefix Then
+                                            FilePut(1, CByte(Asc(Mid(strData_Check_Str2, cnt + 1, 1)) And &HFF))
+                                        Else
+                                            FilePut(1, buff(cnt - intPrefix))
+                                        End If
                                     Next
 
                                     If intFilepoint >= intRseq_Filesize Then
@@ -535,6 +541,22 @@ Strgoal3:
             blnExist = Send(COM_MODE, "@")
             Remote.Timer1.Enabled = False
             FileClose(1) '閉じる
+
+            If Not IsInsideFolder(strRseq_Date, strRseq_Date & "\" & strRseq2_Str) Then
+                If (command_mode > 0) Then
+                    command_err = ("133:Format error.")
+                Else
+                    intChkSum = MsgBox("133:Format error.", MsgBoxStyle.Exclamation, "AF930 ERROR")
+                End If
+
+                If Dir(strFile, FileAttribute.Normal) <> "" Then
+                    Kill(strFile)
+                End If
+
+                Me.Cursor = System.Windows.Forms.Cursors.Default
+                Close()
+                Exit Sub
+            End If
 
             intRseq_Filesize = FileLen(strFile)
 
@@ -626,10 +648,11 @@ Strgoal3:
                     strData_Check_Str2 = ""
 
                     If COM_MODE = 1 Then
-                        If Remote.WinSock1(socket_no).BytesReceived > 0 Then
+                        usbBytes = Remote.WinSock1(socket_no).BytesReceived
+                        If usbBytes > 0 Then
                             Remote.WinSock1(socket_no).GetData(rxData)
                         End If
-                        strData_Check_Str2 = System.Text.Encoding.GetEncoding("Shift_JIS").GetString(rxData, 0, Remote.WinSock1(socket_no).BytesReceived)
+                        strData_Check_Str2 = System.Text.Encoding.GetEncoding("Shift_JIS").GetString(rxData, 0, usbBytes)
                     ElseIf COM_MODE = 3 Then
                         usbStatus = airUSB.USB_ReceiveData(strData_Check_Str2, 0, usbBytes)
                         If usbStatus <> 0 And usbStatus <> &H20001020 Then
@@ -1202,6 +1225,7 @@ err_Renamed:
 
         Dim strMsg As String
         Dim strRet As String    'return value.
+        Dim blnCreated As Boolean = False
 
         If Val("&H" & E_ParaChr.e_hard) < 4720 Then 'ハードが対応してないと使えない
             strRet = "900:This function is not support."
@@ -1225,6 +1249,7 @@ err_Renamed:
 
         If Dir(strMsg, FileAttribute.Directory) = "" Then
             MkDir(strMsg)
+            blnCreated = True
         End If
 
 
@@ -1232,7 +1257,7 @@ err_Renamed:
         If strRet <> "" Then
             On Error Resume Next
             FB8_Exec = strRet
-            System.IO.Directory.Delete(strMsg, True)
+            If blnCreated Then System.IO.Directory.Delete(strMsg, True)
             Exit Function
         Else
             FB8_Exec = ""
@@ -1366,6 +1391,7 @@ err_Renamed:
                                     intStep = 1
                                     strWorkData = strWorkData & Chr(&HD) & Chr(CInt(buff(CInt(startPos))))
                                 End If
+                                startPos = startPos + 1
                             Else
                                 For i = startPos To cnt - 1
                                     If buff(CInt(i)) = &HD Then
@@ -1415,7 +1441,7 @@ err_Renamed:
                                         If Dir(strfolderpath + strRet, FileAttribute.Directory) = "" Then
                                             MkDir(strfolderpath + strRet)
                                         Else
-                                            If (GetAttr(strfolderpath) And FileAttribute.Directory) <> FileAttribute.Directory Then
+                                            If (GetAttr(strfolderpath + strRet) And FileAttribute.Directory) <> FileAttribute.Directory Then
                                                 FB8_Command = "125:YIM Folder Save Error."
                                                 GoTo fb8Exit
                                             End If
