@@ -91,6 +91,8 @@ Inherits System.Windows.Forms.Form
                 ' why the callers disable all buttons first.
                 Application.DoEvents()
                 If time_out Then
+                    Remote.Timer1.Enabled = False
+                    Remote.Reset_ESC()
                     Timeoutstr = "111:AF930 Time Out 01%"
                     tout_err_msg = "111:AF930 Time Out 01"
                     If command_mode > 0 Then
