@@ -586,8 +586,11 @@ escape:
 	
 	
 	
+	Private stab1_prev As Short
+	
 	Private Sub SSTab1_Selecting(ByVal sender As Object, ByVal e As System.Windows.Forms.TabControlCancelEventArgs) Handles SSTab1.Selecting
 		With CType(sender, TabControl)
+			stab1_prev = .SelectedIndex
 			' Disabled tab pages cannot be selected.
 			If .TabPages.Item(e.TabPageIndex).Enabled = False Then
 				e.Cancel = True
@@ -597,8 +600,8 @@ escape:
 	
 	Private Sub SSTab1_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles SSTab1.SelectedIndexChanged
 		' The Static initializer runs on the first call only, so on the first tab change stab1_old
-		' starts as the new index, not the one being left.
-		Static stab1_old As Short = SSTab1.SelectedIndex
+		' starts as the index recorded in SSTab1_Selecting, the one being left.
+		Static stab1_old As Short = stab1_prev
 		
 		Dim ANSWER As Short
 		
