@@ -99,7 +99,7 @@ Partial Friend Class formRemote
 			Next 
 			' L reaches Count only when the loop finished without a match.
 			If L = PC_file.Items.Count Then
-				ResultWork = "206:Current Module File Full"
+				ResultWork = "206:Current Module File Full %"
 				Err_Flag = 1
 				GoTo univ_cmd_exec_Err_Disp
 			End If
@@ -258,8 +258,9 @@ Partial Friend Class formRemote
 						'応答に付加情報を持つ場合 ADD 2002/11/28
 						RES_option1_pos = InStr(ResultWork, " ")
 						' The text before the first space is opt1, and the text between that space
-						' and "[C]" is opt2. For example, "AB 12[C]" gives opt1 "AB" and opt2
-						' "12".
+						' and "[C]" (or "[D]" when there is no "[C]") is opt2. For example,
+						' "AB 12[C]" gives opt1 "AB" and opt2 "12".
+						If RES_option1_pos_End = 0 Then RES_option1_pos_End = RES_option2
 						If RES_option1_pos <> 0 Then
 							opt1 = VB.Left(ResultWork, RES_option1_pos - 1)
 							opt2 = Mid(ResultWork, RES_option1_pos + 1, RES_option1_pos_End - RES_option1_pos - 1)
@@ -348,6 +349,7 @@ univ_cmd_exec_Err_Disp:
                 If UNIV_Univ_mode <> 0 Then
                     '応答に付加情報を持つ場合 ADD 2002/11/28
                     option1 = InStr(ws, " ")
+                    If RES_option1 = 0 Then RES_option1 = RES_option2
                     If option1 <> 0 Then
                         UNIV_opt1 = VB.Left(ws, option1 - 1)
                         UNIV_opt2 = (Mid(ws, option1 + 1, RES_option1 - option1 - 1))
