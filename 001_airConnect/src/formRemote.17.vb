@@ -265,6 +265,7 @@ ERR12:
                    MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation, "Para Set to AF930")
         End If
         Key_onoff(1)
+        all_ok = 0
         command_mode = 0
         Cursor = System.Windows.Forms.Cursors.Default
     End Sub
