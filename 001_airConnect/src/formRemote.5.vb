@@ -75,7 +75,7 @@ Partial Friend Class formRemote
                     ' The field at 27 ends at a NUL. Each character becomes its hex code,
                     ' right-padded with "0" to 40 characters. Example: "AB" gives "4142" followed
                     ' by 36 zeros.
-                    If Hex(Asc(Mid(para_data_com, 27 + (num_MOJI), 1))) = "0" Or Mid(para_data_com, 27 + (num_MOJI), 1) = "" Then
+                    If Mid(para_data_com, 27 + (num_MOJI), 1) = "" OrElse Hex(Asc(Mid(para_data_com, 27 + (num_MOJI), 1))) = "0" Then
                         Exit Do
                     End If
                     If num_MOJI = 0 Then
@@ -96,7 +96,7 @@ Partial Friend Class formRemote
                 Do
                     ' Same for the field at 47, padded to 64 hex characters, while Memory keeps
                     ' the raw text for the label.
-                    If Hex(Asc(Mid(para_data_com, 47 + (num_MOJI), 1))) = "0" Or Mid(para_data_com, 47 + (num_MOJI), 1) = "" Then
+                    If Mid(para_data_com, 47 + (num_MOJI), 1) = "" OrElse Hex(Asc(Mid(para_data_com, 47 + (num_MOJI), 1))) = "0" Then
                         Exit Do
                     End If
                     If num_MOJI = 0 Then
@@ -328,7 +328,7 @@ Partial Friend Class formRemote
                     ' zero, so progress jumps straight to 100.
                     If response_size = 0 Then response_size = receive_size
                     If File_ACT = "FUNC 42" Then
-                        i = Convert.ToInt16(receive_size / response_size * 100)
+                        i = Convert.ToInt32(receive_size / response_size * 100)
                         ' Redraws only when the percentage rises by more than one point; values
                         ' over 100 are clamped because the reply can outgrow the estimate.
                         If i_max + 1 < i Then
@@ -397,6 +397,7 @@ Partial Friend Class formRemote
             End If
         End If
 command_send_err:
+        If Err.Number <> 0 Then tout_err_msg = Err.Description
         Command_Send = ""
     End Function
 
@@ -583,7 +584,7 @@ command_send2_exit_ok:
                     receive_size = Len(receive_data_Renamed)
                     If response_size = 0 Then response_size = receive_size
                     If File_ACT = "FUNC 42" Then
-                        i = Convert.ToInt16(receive_size / response_size * 100)
+                        i = Convert.ToInt32(receive_size / response_size * 100)
                         If i_max + 1 < i Then
                             If i > 100 Then
                                 File.ProgressBar1.Value = 100
@@ -642,6 +643,7 @@ command_send2_exit_ok:
             End If
         End If
 command_send_err:
+        If Err.Number <> 0 Then tout_err_msg = Err.Description
         Command_SendA = ""
     End Function
 
