@@ -474,7 +474,7 @@ entry:
 			If command_mode > 0 Then
 				command_err = VB.Left(rcv_data, InStr(rcv_data, "%") - 1)
 			Else
-				If InStr(rcv_data, vbLf) Then
+				If InStr(rcv_data, vbLf) > 0 AndAlso InStr(rcv_data, vbLf) < InStr(rcv_data, "%") Then
 					' This shows the text between the first LF and the first "%". For "AB", CR,
 					' LF, "123:Err%" (LF at 4, "%" at 12), Right keeps 8 characters and Left keeps
 					' 7, which gives "123:Err".
@@ -622,7 +622,7 @@ Comm_Err:
 			If command_mode > 0 Then
 				command_err = VB.Left(rcv_data, InStr(rcv_data, "%") - 1)
 			Else
-				If InStr(rcv_data, vbLf) Then
+				If InStr(rcv_data, vbLf) > 0 AndAlso InStr(rcv_data, vbLf) < InStr(rcv_data, "%") Then
 					' This uses the same LF and "/" trimming as in Command_Send4.
 					a = MsgBox(VB.Left(VB.Right(rcv_data, Len(rcv_data) - (InStr(rcv_data, vbLf))), InStr(rcv_data, "%") - 1 - InStr(rcv_data, vbLf)), MsgBoxStyle.Critical, "AF930 ERROR")
 				Else
