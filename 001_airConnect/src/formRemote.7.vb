@@ -29,6 +29,7 @@ Partial Friend Class formRemote
         Dim io_err As Integer
         Dim recvnum As Integer
         Dim Dummuy_ok As Boolean
+        Dim file_created As Boolean
 
         err_code = ""
 
@@ -99,6 +100,7 @@ Partial Friend Class formRemote
             End If
 
             FileOpen(1, data, OpenMode.Output)
+            file_created = True
 
             ' The timeout is re-armed after every receipt, so it counts idle time since the last
             ' data rather than total time.
@@ -133,6 +135,8 @@ Partial Friend Class formRemote
                     ' the read with error 902.
                     If ret2 = 0UI Or ret2 = 536875040UI Then
                     Else
+                        Timer1.Enabled = False
+                        FileClose(1)
                         Reset_ESC()
                         If command_mode > 0 Then
                             command_err = "902:USB Communication Error."
@@ -309,11 +313,13 @@ Partial Friend Class formRemote
         End If
 
 ' This is reached when Command_Send2 returns 1, after a timeout, or on any runtime error. It
-' closes file 1, deletes the output file and returns "".
+' closes file 1, deletes the output file if this call created it, and returns "".
 Send_err:
         'エラーが発生した時の処理
         FileClose(1)
-        Kill(data)
+        If file_created Then
+            Kill(data)
+        End If
         Command_Send5 = ""
 
     End Function
