@@ -238,17 +238,17 @@ Partial Friend Class formRemote
 		'-------------------------------------------------------------
 		'ERR:1 F_F0_F:F_D6_f〜F_D6_Sの範囲にあること
 		'-------------------------------------------------------------
-		If F_F0_F.Text < frmMemConfig.F_D6_F.Text Or F_F0_F.Text > frmMemConfig.F_D6_S.Text Then
+		If CULng("&H" & F_F0_F.Text) < CULng("&H" & frmMemConfig.F_D6_F.Text) Or CULng("&H" & F_F0_F.Text) > CULng("&H" & frmMemConfig.F_D6_S.Text) Then
 			ret = 5
 		'-------------------------------------------------------------
 		'ERR:2 F_F0_L:F_D6_f〜F_D6_Sの範囲にあること
 		'-------------------------------------------------------------
-		ElseIf F_F0_L.Text < frmMemConfig.F_D6_F.Text Or F_F0_L.Text > frmMemConfig.F_D6_S.Text Then
+		ElseIf CULng("&H" & F_F0_L.Text) < CULng("&H" & frmMemConfig.F_D6_F.Text) Or CULng("&H" & F_F0_L.Text) > CULng("&H" & frmMemConfig.F_D6_S.Text) Then
 			ret = 6
 		'------------------------------------------------------------------
 		'ERR:3 F_F0_F:F_F0_Lよりも小さい値
 		'------------------------------------------------------------------
-		ElseIf F_F0_F.Text > F_F0_L.Text Then
+		ElseIf CULng("&H" & F_F0_F.Text) > CULng("&H" & F_F0_L.Text) Then
 			ret = 7
 		'-------------------------------------------------------------
         'ERR:4 txtCAN_Target_CanId:必須入力項目であること
