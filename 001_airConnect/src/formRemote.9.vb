@@ -222,6 +222,7 @@ L1:
             Exit Sub
         End If
 L3:
+        FileClose(1)
         ' Runtime errors also land here through On Error. An empty message becomes the generic
         ' timeout text, but a message left over from an earlier failure is reported as it is.
         If tout_err_msg = "" Then tout_err_msg = "111:AF930 Time Out 01"
@@ -354,6 +355,7 @@ L0:
         Pro_bin_Send_start = 1
         Exit Function
 L2:
+        FileClose(1)
         If tout_err_msg = "" Then tout_err_msg = "111:AF930 Time Out 01"
         If command_mode > 0 Then
             command_err = tout_err_msg
