@@ -730,6 +730,12 @@ Public Class FileOperationTests
                            End Sub)
                  End Sub)
         Assert.Contains("FOFOLD2.YIM", Items(Remote.M_list))
+        ' The Delete key on the tree with no node chosen deletes nothing.
+        OnForms(Sub() frmTreeView.SelectedNode = Nothing)
+        UserDoes(Sub() GetType(Control).GetMethod("OnKeyUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frmTreeView.TreeView1, New Object() {New KeyEventArgs(Keys.Delete)}),
+                 Sub()
+                 End Sub)
+        Assert.Contains("FOFOLD2.YIM", Items(Remote.M_list))
         ' Delete: the entry chosen in the list, after the confirmation.
         OnForms(Sub() Remote.M_list.SelectedIndex = Remote.M_list.Items.IndexOf("FOFOLD1.YIM"))
         UserDoes(Sub() Click(Remote.Command14(2)),

@@ -363,6 +363,7 @@ Friend Class formTreeView
 
     Sub mnuFolder_Delete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFolder_Delete.Click
         On Error Resume Next
+        If IsNothing(SelectedNode) Then Exit Sub
 
         If command_mode <> 0 Then
             MsgBox("Other command executing." & vbCrLf & "AF930 is busy.", MsgBoxStyle.Critical, "AF930 ERROR")
