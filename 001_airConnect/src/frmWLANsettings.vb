@@ -170,6 +170,7 @@ Public Class frmWLANsettings
         'パスワード変更ダイアログを表示
         Dim dialog As New frmChangeWlanWindowPassword
         dialog.ShowDialog()
+        dialog.Dispose()
     End Sub
 
 #Region "<<Wlan関連>>"
