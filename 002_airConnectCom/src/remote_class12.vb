@@ -118,7 +118,7 @@ Imports Microsoft.Win32
 				
 				' This must run before AppDomain.Unload. Once the domain is unloaded, the object
 				' living in it can no longer be called.
-				az_cls.thread_abort()
+				If az_cls IsNot Nothing Then az_cls.thread_abort()
 				
                 ' Dispose all managed resources.
                 az_cls = Nothing
