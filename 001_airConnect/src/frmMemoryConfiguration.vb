@@ -100,18 +100,16 @@ Public Class frmMemoryConfiguration
 		Dim shtResult As Short
 		Dim intRest, intIndex As Integer
 		Dim strItem As String = ""
-		' These are text comparisons. They order correctly only while both sides are eight digits
-		' in the same letter case.
-		If F_D6_F.Text > F_D6_S.Text Then
+		If CULng("&H" & F_D6_F.Text) > CULng("&H" & F_D6_S.Text) Then
 			shtResult = 1
 			strItem = "Flash ROM Address"
-		ElseIf F_F5_F.Text < F_D6_F.Text Or F_F5_F.Text > F_D6_S.Text Then
+		ElseIf CULng("&H" & F_F5_F.Text) < CULng("&H" & F_D6_F.Text) Or CULng("&H" & F_F5_F.Text) > CULng("&H" & F_D6_S.Text) Then
 			shtResult = 2
 			strItem = "Buffer Area(FUNC F5) Data"
-		ElseIf F_F5_L.Text < F_D6_F.Text Or F_F5_L.Text > F_D6_S.Text Then
+		ElseIf CULng("&H" & F_F5_L.Text) < CULng("&H" & F_D6_F.Text) Or CULng("&H" & F_F5_L.Text) > CULng("&H" & F_D6_S.Text) Then
 			shtResult = 3
 			strItem = "Buffer Area(FUNC F5) Data"
-		ElseIf F_F5_F.Text > F_F5_L.Text Then
+		ElseIf CULng("&H" & F_F5_F.Text) > CULng("&H" & F_F5_L.Text) Then
 			shtResult = 4
 			strItem = "Buffer Area(FUNC F5) Data"
 		Else
