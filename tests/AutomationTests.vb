@@ -84,7 +84,11 @@ Public Class AutomationTests
     Private Function WaitEnd(Optional ByVal sel As Boolean = False) As String
         Dim d As String = ""
         For i As Integer = 1 To 100
-            If If(sel, E.select_status(d), E.END_status(d)) Then Return d
+            If If(sel, E.select_status(d), E.END_status(d)) Then
+                ' The end is reported just before the program's last cleanup clears command_mode.
+                Threading.SpinWait.SpinUntil(Function() command_mode = 0, 5000)
+                Return d
+            End If
             Threading.Thread.Sleep(100)
         Next
         Throw New TimeoutException("no end status; command_mode " & command_mode)
