@@ -130,7 +130,7 @@ Public Class AutomationTests
 
     '===== engine and identity =====
     <Fact>
-    Public Sub Job31_AppText_Info_and_status()
+    Public Sub AppText_Info_and_status()
         Dim old As String = E.GetAppText()
         E.SetAppText("AUTOMATION TEST")
         Assert.Equal("AUTOMATION TEST", E.GetAppText())
@@ -147,7 +147,7 @@ Public Class AutomationTests
 
     '===== link =====
     <Fact>
-    Public Sub Job32_Link_USB_LAN_break_and_reconnect()
+    Public Sub Link_USB_LAN_break_and_reconnect()
         Dim mark As Integer = F.LogMark()
         Assert.True(E.com_check("USB", 0, ""), Err())
         ' Reset (CAN), then the parameters: U62 (Para_Rcv) or 0x1A (Para_Get).
@@ -222,7 +222,7 @@ Public Class AutomationTests
 
     '===== modules =====
     <Fact>
-    Public Sub Job33_Modules_create_select_copy_delete_info()
+    Public Sub Modules_create_select_copy_delete_info()
         UseModule("AT33A.YIM")
         Assert.True(E.file_download(PcFile("DATA.HEX", HEX1)), Err())
         Assert.Equal("DATA.HEX", CurrentFile())
@@ -264,7 +264,7 @@ Public Class AutomationTests
 
     '===== files of the current module =====
     <Fact>
-    Public Sub Job34_Module_files_download_select_load_upload_purge()
+    Public Sub Module_files_download_select_load_upload_purge()
         UseModule("AT34.YIM")
         Assert.True(E.file_download(PcFile("DATA.HEX", HEX1)), Err())
         Assert.True(E.START_file_download(PcFile("DATA2.HEX", HEX2)), Err())
@@ -303,7 +303,7 @@ Public Class AutomationTests
 
     '===== DOS area files =====
     <Fact>
-    Public Sub Job35_DOS_files_round_trip_and_control_purge()
+    Public Sub DOS_files_round_trip_and_control_purge()
         UseModule("AT35.YIM")
         Assert.True(E.dosfile_download(PcFile("B35A.TXT", "bundle A" & vbCrLf)), Err())
         Assert.True(E.START_dosfile_download(PcFile("B35B.TXT", "bundle B")), Err())
@@ -328,7 +328,7 @@ Public Class AutomationTests
 
     '===== control module and parameters =====
     <Fact>
-    Public Sub Job36_Parameter_file_round_trip()
+    Public Sub Parameter_file_round_trip()
         ' As the engine starts (Module1.Main): earlier calls may have switched the full parameter read on.
         Dim was As Boolean = Para_Rcv_Flag
         Para_Rcv_Flag = False
@@ -348,7 +348,7 @@ Public Class AutomationTests
     End Sub
 
     <Fact>
-    Public Sub Job36_Control_module_buffer_clear_and_format()
+    Public Sub Control_module_buffer_clear_and_format()
         UseModule("AT36B.YIM")
         Assert.True(E.control_module_download(PcFile("PROG.CM", "definition program")), Err())
         Dim cm As String = "", b As String = "", c As String = "", d As String = "", cur As String = ""
@@ -372,7 +372,7 @@ Public Class AutomationTests
 
     '===== device functions =====
     <Fact>
-    Public Sub Job37_Target_actions_sums_and_end_status()
+    Public Sub Target_actions_sums_and_end_status()
         UseModule("AT37.YIM")
         Assert.True(E.file_download(PcFile("DATA.HEX", HEX1)), Err())
         Assert.True(E.device_erase(), Err())
@@ -399,7 +399,7 @@ Public Class AutomationTests
 
     '===== folders and full paths =====
     <Fact>
-    Public Sub Job38_Folder_lists_DOS_area_and_unsupported_full_paths()
+    Public Sub Folder_lists_DOS_area_and_unsupported_full_paths()
         UseModule("AT38.YIM")
         Dim size1 As String = "", size2 As String = ""
         Assert.True(E.dos_area_get(size1), Err())
@@ -426,7 +426,7 @@ Public Class AutomationTests
 
     '===== universal commands =====
     <Fact>
-    Public Sub Job39_Universal_commands_run_on_the_device()
+    Public Sub Universal_commands_run_on_the_device()
         UseModule("AT39.YIM")
         Assert.True(E.dosfile_download(PcFile("CMD39.TXT", "command")), Err())
         Assert.True(E.univ_cmd("CMD39.TXT", "RES1.TXT"), Err())
@@ -442,7 +442,7 @@ Public Class AutomationTests
     End Sub
 
     <Fact>
-    Public Sub Job39_univ_cmd2_runs_and_univ_cmd2_status_returns_its_answer()
+    Public Sub univ_cmd2_runs_and_univ_cmd2_status_returns_its_answer()
         UseModule("AT39B.YIM")
         Assert.True(E.dosfile_download(PcFile("CMD39.TXT", "command")), Err())
         Dim a1 As String = "12", a2 As String = "AB"
@@ -472,7 +472,7 @@ Public Class AutomationTests
     End Function
 
     <Fact>
-    Public Sub Job39_new_univ_cmd_runs_a_command_file()
+    Public Sub new_univ_cmd_runs_a_command_file()
         ' new_univ_cmd takes drive-letter paths; MONO_IOMAP resolves "C:\" to a folder "C:" here.
         Dim dir As String = Path.GetFullPath("C:")
         Directory.CreateDirectory(dir)
@@ -495,7 +495,7 @@ Public Class AutomationTests
 
     '===== ysv, led, count, version, display =====
     <Fact>
-    Public Sub Job40_Unsupported_members_version_and_display()
+    Public Sub Unsupported_members_version_and_display()
         Dim s As String = "x"
         For Each c As Func(Of Boolean) In {Function() E.ysv_exec("A", "1"), Function() E.ysv_check("A", "1"), Function() E.ysv_break(),
                                            Function() E.ysv_status(s), Function() E.ysv_start_chk(), Function() E.ysv_end_chk(),
@@ -531,7 +531,7 @@ Public Class AutomationTests
 
     '===== licences and identity =====
     <Fact>
-    Public Sub Job41_Licences_and_serials()
+    Public Sub Licences_and_serials()
         Assert.True(E.add_licence(PcFile("LIC41.ALC", "licence 41")), Err())
         Dim list As String = ""
         Assert.True(E.read_licence(list), Err())
@@ -548,7 +548,7 @@ Public Class AutomationTests
 
     '===== settings and logs =====
     <Fact>
-    Public Sub Job42_Time_log_setting_and_log_files()
+    Public Sub Time_log_setting_and_log_files()
         UseModule("AT42.YIM")
         Dim now As Date = Date.Now
         Dim mark As Integer = F.LogMark()
@@ -581,7 +581,7 @@ Public Class AutomationTests
     End Sub
 
     <Fact>
-    Public Sub Job42_WLAN_setting_is_checked_and_sent()
+    Public Sub WLAN_setting_is_checked_and_sent()
         Dim old As String = Ask("UCE1")
         old = old.Substring(old.IndexOf("[WLAN]"), old.IndexOf("[END]") + 7 - old.IndexOf("[WLAN]"))
         Try
@@ -596,7 +596,7 @@ Public Class AutomationTests
 
     '===== YIM folders and batch =====
     <Fact>
-    Public Sub Job43_YIM_folder_save_and_load_round_trip()
+    Public Sub YIM_folder_save_and_load_round_trip()
         UseModule("AT43.YIM")
         Assert.True(E.file_download(PcFile("DATA.HEX", HEX1)), Err())
         Assert.True(E.dosfile_download(PcFile("B43.TXT", "bundle 43")), Err())
@@ -617,7 +617,7 @@ Public Class AutomationTests
     End Sub
 
     <Fact>
-    Public Sub Job43_batch_download_of_a_prepared_folder()
+    Public Sub batch_download_of_a_prepared_folder()
         PcFile("AT43B\Config\AT43B.CM", "definition program")
         PcFile("AT43B\Object\DATA.HEX", HEX1)
         PcFile("AT43B\Object\A.BIN", "binary object")
