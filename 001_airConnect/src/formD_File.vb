@@ -277,9 +277,9 @@ Inherits System.Windows.Forms.Form
             Exit Sub
         End If
 
-        ' Command mode skips the question. 1 is the value MsgBox returns for OK.
+        ' Command mode skips the question.
         If command_mode > 0 Then    '100619
-            result = 1
+            result = MsgBoxResult.Ok
         Else
             result = MsgBox(F_Label.Text & vbCrLf & "Purge OK?", MsgBoxStyle.OkCancel Or MsgBoxStyle.Question)
         End If

@@ -644,10 +644,9 @@ DATA_TOUT:
                     Case 2 : send_data = "UB1" & temp & vbCr & "U" & vbCr & vbCr
                     Case 3
                         exchange_flg = True
-                        ' In command mode no prompt is shown. 1 equals MsgBoxResult.Ok, so the
-                        ' delete proceeds.
+                        ' In command mode no prompt is shown and the delete proceeds.
                         If command_mode > 0 Then
-                            result = 1
+                            result = MsgBoxResult.Ok
                         Else
                             result = MsgBox(temp & vbCrLf & "Delete OK?", MsgBoxStyle.Question + MsgBoxStyle.OkCancel)
                         End If
@@ -661,7 +660,7 @@ DATA_TOUT:
                     Case 4 : send_data = "UB3" & temp & vbCr & "U" & vbCr & vbCr
                     Case 5
                         If command_mode > 0 Then
-                            result = 1
+                            result = MsgBoxResult.Ok
                         Else
                             result = MsgBox(temp & vbCrLf & "Purge OK?", MsgBoxStyle.Question + MsgBoxStyle.OkCancel)
                         End If

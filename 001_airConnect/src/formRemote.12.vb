@@ -14,7 +14,7 @@ Partial Friend Class formRemote
 		' while it runs and back to 0 when it ends.
 		If command_mode <> 0 Then
 			
-			ans = MsgBox("Other command executing." & vbNewLine & "AF930 is busy.", 16, "AF930 ERROR") 
+			ans = MsgBox("Other command executing." & vbNewLine & "AF930 is busy.", MsgBoxStyle.Critical, "AF930 ERROR") 
 			Exit Sub
 		End If
 		
@@ -34,7 +34,7 @@ Partial Friend Class formRemote
 			command_mode = 0
 			Exit Sub
 		End If
-		ans = MsgBox("Parameters are not set into AF930." & vbNewLine & "Push the ""OK""Button or ""Cancel""Button.", 32, "Parameter set") 
+		ans = MsgBox("Parameters are not set into AF930." & vbNewLine & "Push the ""OK""Button or ""Cancel""Button.", MsgBoxStyle.Question, "Parameter set") 
 	End Sub
 	
 	
@@ -127,11 +127,11 @@ Partial Friend Class formRemote
 		
 		' While com_if_exec is set, the exit is taken as confirmed.
 		If com_if_exec Then
-			ans = 1
+			ans = MsgBoxResult.Ok
 		Else
-			ans = MsgBox("Terminate the 'Remote Controller' ?", 33, "confirmation")
+			ans = MsgBox("Terminate the 'Remote Controller' ?", MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, "confirmation")
 		End If
-		If ans = 1 Then
+		If ans = MsgBoxResult.Ok Then
 			Sleep(500)
 			WinSock1(socket_no).Close()
 			Application.DoEvents()
@@ -196,7 +196,7 @@ Partial Friend Class formRemote
 		Dim ANSWER As Short
 		If command_mode <> 0 Then
 			
-            ANSWER = MsgBox("Other command executing." & vbNewLine & "AF930 is busy.", 16, "AF930 ERROR")
+            ANSWER = MsgBox("Other command executing." & vbNewLine & "AF930 is busy.", MsgBoxStyle.Critical, "AF930 ERROR")
             Exit Sub
 		End If
 		
@@ -204,8 +204,8 @@ Partial Friend Class formRemote
 			command_mode = - 1
 			
 			' Cancel skips the dialog, but command_mode is still reset below.
-			ANSWER = MsgBox("PROGRAM ?", 33, "Target Action")
-            If ANSWER = 1 Then
+			ANSWER = MsgBox("PROGRAM ?", MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, "Target Action")
+            If ANSWER = MsgBoxResult.Ok Then
                 Me.Cursor = Cursors.WaitCursor
                 Dev_mode = 6
                 DEV_FUNC = New formDEV_FUNC
@@ -216,7 +216,7 @@ Partial Friend Class formRemote
 			Exit Sub
 		End If
 		
-		ANSWER = MsgBox("Parameters are not set into AF930." & vbNewLine & "Push the ""OK""Button or ""Cancel""Button.", 32, "Parameter set")
+		ANSWER = MsgBox("Parameters are not set into AF930." & vbNewLine & "Push the ""OK""Button or ""Cancel""Button.", MsgBoxStyle.Question, "Parameter set")
 	End Sub
 	
 	
@@ -232,14 +232,14 @@ Partial Friend Class formRemote
 		' command_err instead of a message box.
 		If command_mode <> 0 And command_mode <> 249 Then
 			
-			ANSWER = MsgBox("Other command executing." & vbNewLine & "AF930 is busy.", 16, "AF930 ERROR")
+			ANSWER = MsgBox("Other command executing." & vbNewLine & "AF930 is busy.", MsgBoxStyle.Critical, "AF930 ERROR")
 			Exit Sub
 		End If
 		
 		If iEDIT = 0 Then
 			If command_mode = 0 Then
-				ANSWER = MsgBox("Control File All Purge ?", 49, "Function")
-				If ANSWER = 2 Then
+				ANSWER = MsgBox("Control File All Purge ?", MsgBoxStyle.OkCancel Or MsgBoxStyle.Exclamation, "Function")
+				If ANSWER = MsgBoxResult.Cancel Then
 					Exit Sub
 				End If
 			End If
@@ -304,7 +304,7 @@ Partial Friend Class formRemote
 		Dim ANSWER As Integer
 		If command_mode <> 0 Then
 			
-			ANSWER = MsgBox("Other command executing." & vbNewLine & "AF930 is busy.", 16, "AF930 ERROR")
+			ANSWER = MsgBox("Other command executing." & vbNewLine & "AF930 is busy.", MsgBoxStyle.Critical, "AF930 ERROR")
 			Exit Sub
 		End If
 		
@@ -323,22 +323,22 @@ Partial Friend Class formRemote
 			Exit Sub
 		End If
 		
-		ANSWER = MsgBox("Parameters are not set into AF930." & vbNewLine & "Push the ""OK""Button or ""Cancel""Button.", 32, "Parameter set")
+		ANSWER = MsgBox("Parameters are not set into AF930." & vbNewLine & "Push the ""OK""Button or ""Cancel""Button.", MsgBoxStyle.Question, "Parameter set")
 	End Sub
 	
 	Private Sub read_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles read.Click
 		Dim ANSWER As Short
 		If command_mode <> 0 Then
 			
-			ANSWER = MsgBox("Other command executing." & vbNewLine & "AF930 is busy.", 16, "AF930 ERROR")
+			ANSWER = MsgBox("Other command executing." & vbNewLine & "AF930 is busy.", MsgBoxStyle.Critical, "AF930 ERROR")
 			Exit Sub
 		End If
 		
 		If iEDIT = 0 Then
 			command_mode = - 1
 			
-			ANSWER = MsgBox("READ ?", 33, "Target Action")
-			If ANSWER = 1 Then
+			ANSWER = MsgBox("READ ?", MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, "Target Action")
+			If ANSWER = MsgBoxResult.Ok Then
 				Me.Cursor = Cursors.WaitCursor
 				Dev_mode = 4
 				DEV_FUNC = New formDEV_FUNC
@@ -349,20 +349,20 @@ Partial Friend Class formRemote
 			Exit Sub
 		End If
 		
-		ANSWER = MsgBox("Parameters are not set into AF930." & vbNewLine & "Push the ""OK""Button or ""Cancel""Button.", 32, "Parameter set")
+		ANSWER = MsgBox("Parameters are not set into AF930." & vbNewLine & "Push the ""OK""Button or ""Cancel""Button.", MsgBoxStyle.Question, "Parameter set")
 	End Sub
 	
 	Private Sub blank_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles blank.Click
 		Dim ANSWER As Short
 		If command_mode <> 0 Then
-			ANSWER = MsgBox("Other command executing." & vbNewLine & "AF930 is busy.", 16, "AF930 ERROR")
+			ANSWER = MsgBox("Other command executing." & vbNewLine & "AF930 is busy.", MsgBoxStyle.Critical, "AF930 ERROR")
 			Exit Sub
 		End If
 		
 		If iEDIT = 0 Then
 			command_mode = -1
-			ANSWER = MsgBox("BLANK ?", 33, "Target Action")
-			If ANSWER = 1 Then
+			ANSWER = MsgBox("BLANK ?", MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, "Target Action")
+			If ANSWER = MsgBoxResult.Ok Then
 				Me.Cursor = Cursors.WaitCursor
 				Dev_mode = 5
 				DEV_FUNC = New formDEV_FUNC
@@ -373,7 +373,7 @@ Partial Friend Class formRemote
 			Exit Sub
 		End If
 		
-		ANSWER = MsgBox("Parameters are not set into AF930." & vbNewLine & "Push the ""OK""Button or ""Cancel""Button.", 32, "Parameter set")
+		ANSWER = MsgBox("Parameters are not set into AF930." & vbNewLine & "Push the ""OK""Button or ""Cancel""Button.", MsgBoxStyle.Question, "Parameter set")
 	End Sub
 	
 	Public Function Reset_ESC2() As Short
@@ -537,7 +537,7 @@ Partial Friend Class formRemote
 					command_err = VB.Left(W_Cmd, InStr(W_Cmd, "%") - 1)
 				Else
 					
-					msg_box = MsgBox(VB.Left(W_Cmd, InStr(W_Cmd, "%") - 1), 16, "AF930 ERROR")
+					msg_box = MsgBox(VB.Left(W_Cmd, InStr(W_Cmd, "%") - 1), MsgBoxStyle.Critical, "AF930 ERROR")
 				End If
 				
 				RETURN_Renamed = Reset_ESC()
@@ -612,12 +612,12 @@ escape:
 		' password.
 		If command_mode <= 0 Then
 			If Comm_Err = 0 Then
-				' Leaving the tab that holds unsent edits asks first. No (7) redraws the old tab
+				' Leaving the tab that holds unsent edits asks first. No redraws the old tab
 				' from the stored parameters and drops the edits, and Yes goes back. Setting
 				' SelectedIndex raises this event again.
 				If iEDIT = 1 And SSTab1.SelectedIndex <> iEDIT_P Then
-					ANSWER = MsgBox("Parameters are not set into AF930." & vbNewLine & "Return to previous window.", 36, "Parameter set")
-					If ANSWER = 7 Then
+					ANSWER = MsgBox("Parameters are not set into AF930." & vbNewLine & "Return to previous window.", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Parameter set")
+					If ANSWER = MsgBoxResult.No Then
 						Select Case stab1_old
 							Case 0
 								CRTset_HostInterfaceConfiguration()

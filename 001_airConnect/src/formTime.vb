@@ -93,7 +93,7 @@ Friend Class formTime
 		If SystemTime = True Then
 			fl_result = Get_SystemTime(intyear, intmonth, intday, inttime, intminute)
 			If fl_result = False Then
-				MsgBox("System Time Error!", CShort(MsgBoxStyle.OkOnly) + CShort(MsgBoxStyle.Critical), "System Time")
+				MsgBox("System Time Error!", MsgBoxStyle.OkOnly Or MsgBoxStyle.Critical, "System Time")
 				
 				' Falls back to 2000-01-01 00:00, the first entry of every list, so Init_Combo
 				' still gets valid indices.
@@ -108,7 +108,7 @@ Friend Class formTime
 			Remote.SSTab1.SelectedIndex = 3
 			fl_result = Get_WriterTime(intyear, intmonth, intday, inttime, intminute)
 			If fl_result = False Then
-				MsgBox("Writer Time Error!", CShort(MsgBoxStyle.OkOnly) + CShort(MsgBoxStyle.Critical), "Writer Time")
+				MsgBox("Writer Time Error!", MsgBoxStyle.OkOnly Or MsgBoxStyle.Critical, "Writer Time")
 				
 				Unload_Flag = True
 				Exit Sub
@@ -410,7 +410,7 @@ Friend Class formTime
 			If command_mode > 0 Then
 				command_err = tout_err_msg
 			Else
-				MsgBox(tout_err_msg, CShort(MsgBoxStyle.Critical), "Set Time")
+				MsgBox(tout_err_msg, MsgBoxStyle.Critical, "Set Time")
 			End If
 			Set_Time = False
 			Exit Function
@@ -429,7 +429,7 @@ Friend Class formTime
 			If command_mode > 0 Then
 				command_err = tout_err_msg
 			Else
-				MsgBox(tout_err_msg, CShort(MsgBoxStyle.Critical), "Set Time")
+				MsgBox(tout_err_msg, MsgBoxStyle.Critical, "Set Time")
 			End If
 			Set_Time = False
 			Exit Function
@@ -449,7 +449,7 @@ Friend Class formTime
 			If command_mode > 0 Then
 				command_err = tout_err_msg
 			Else
-				MsgBox(tout_err_msg, CShort(MsgBoxStyle.Critical), "Set Time")
+				MsgBox(tout_err_msg, MsgBoxStyle.Critical, "Set Time")
 			End If
 			Set_Time = False
 			Exit Function
@@ -462,7 +462,7 @@ Friend Class formTime
 		End If
 		
 		If command_mode < 0 Then
-			MsgBox("Writer Time was set.", CShort(MsgBoxStyle.OkOnly), " Set Time")
+			MsgBox("Writer Time was set.", MsgBoxStyle.OkOnly, " Set Time")
 		End If
 		
 		Set_Time = True
@@ -474,7 +474,7 @@ error_proc:
 		If command_mode > 0 Then
 			command_err = "127:Time Set Error"
 		Else
-			MsgBox("127:Time Set Error", CShort(MsgBoxStyle.Critical), " Set Time")
+			MsgBox("127:Time Set Error", MsgBoxStyle.Critical, " Set Time")
 		End If
 		
 		Set_Time = False
