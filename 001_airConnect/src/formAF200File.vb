@@ -95,7 +95,7 @@ Friend Class formAF200File
         Dim rxData(4096) As Byte
 
         ReDim buff_int(1024)
-        On Error GoTo err_Renamed
+        On Error GoTo Prog_Err
         strHeader = ""
 
         If File_ACT = "FUNC B8" Then
@@ -919,7 +919,7 @@ ex_Finish:
         Close()
 
         Exit Sub
-err_Renamed:
+Prog_Err:
         strStr = ""
         Resume ex_Finish
     End Sub

@@ -379,8 +379,8 @@ Partial Friend Class formRemote
 	Public Function Reset_ESC2() As Short
 		Dim responce As String
 		
-		Dim RETURN_Renamed As Short
-		RETURN_Renamed = 0
+		Dim result As Short
+		result = 0
 		responce = ""
 		Dim receive_ok As Boolean
 		' In dummy mode, a failed Dummy_Recv returns 0 with the text before "%" as the error. A
@@ -389,7 +389,7 @@ Partial Friend Class formRemote
 			receive_ok = Dummy_Recv(responce)
 			If Not receive_ok Then
 				tout_err_msg = VB.Left(responce, InStr(responce, "%") - 1)
-				Reset_ESC2 = RETURN_Renamed
+				Reset_ESC2 = result
 				Exit Function
 			End If
 		End If
@@ -411,15 +411,15 @@ Partial Friend Class formRemote
 		
 		If InStr(responce, Chr(25)) = 0 Then
 			
-			RETURN_Renamed = Reset_ESC()
+			result = Reset_ESC()
 		Else
 			
-			RETURN_Renamed = 1
+			result = 1
 		End If
 		Timer2.Interval = CInt(TIME_OUT_SEC / 2)
 		Timer3.Interval = TIME_OUT_SEC
 		
-		Reset_ESC2 = RETURN_Renamed
+		Reset_ESC2 = result
 	End Function
 	
 	Public Function Para_Send() As Boolean
@@ -427,7 +427,7 @@ Partial Friend Class formRemote
 		On Error GoTo escape
 		
 		Dim W_Cmd As String
-		Dim RETURN_Renamed As Boolean
+		Dim result As Boolean
 		Dim CR_count As Integer
 		Dim msg_box As Integer
 		Dim receive_ok As Boolean
@@ -511,7 +511,7 @@ Partial Friend Class formRemote
 		
 		Timer1.Enabled = False
 		
-		RETURN_Renamed = True
+		result = True
 		oneChr = ""
 		' On USB, the timeout is shortened for this one trailing read and put back to TIME_OUT_SEC
 		' / 2 right after.
@@ -540,11 +540,11 @@ Partial Friend Class formRemote
 					msg_box = MsgBox(VB.Left(W_Cmd, InStr(W_Cmd, "%") - 1), MsgBoxStyle.Critical, "AF930 ERROR")
 				End If
 				
-				RETURN_Renamed = Reset_ESC()
+				result = Reset_ESC()
 				Para_Send = False
 				Exit Function
 			Else
-				Para_Send = RETURN_Renamed
+				Para_Send = result
 				Exit Function
 			End If
 			

@@ -92,7 +92,7 @@ Partial Friend Class formRemote
 		BLOCK_ARA = wBLOCK
 	End Function
 
-	Public Function BLOCK_ARA_SUB(ByRef cur As String, ByRef start As String, ByRef size_Renamed As String, ByRef FR As String) As String
+	Public Function BLOCK_ARA_SUB(ByRef cur As String, ByRef start As String, ByRef size As String, ByRef FR As String) As String
 		Dim wBLOCK As String
 		Dim wStart As ULong
 		Dim wCur As ULong
@@ -101,10 +101,10 @@ Partial Friend Class formRemote
 		' size must be non-zero. Example: start 00010000, size 00008000, cur 00019000 steps wStart
 		' to 00018000 and then 00020000. The result is 00018000 for "F", otherwise 0001FFFF.
 		Do Until wCur < wStart
-			wStart = wStart + CULng("&H" & size_Renamed)
+			wStart = wStart + CULng("&H" & size)
 		Loop
 		If FR = "F" Then
-			wBLOCK = Strings.Right("00000000" & Hex((wStart - CULng("&H" & size_Renamed))), 8)
+			wBLOCK = Strings.Right("00000000" & Hex((wStart - CULng("&H" & size))), 8)
 		Else
 			wBLOCK = Strings.Right("00000000" & Hex((wStart - 1UL)), 8)
 		End If

@@ -219,8 +219,8 @@ Partial Friend Class formRemote
         LnCurFold = Trim$(LnCurFold)
     End Function
 
-    Public Function Command_Send(ByRef command_Renamed As String) As String
-        Dim receive_data_Renamed, ch_data As String
+    Public Function Command_Send(ByRef command As String) As String
+        Dim receive_data, ch_data As String
         Dim i, i_max, response_size, receive_size As Integer
         Dim Dummydata As String
         Dim wkSize As Integer
@@ -264,9 +264,9 @@ Partial Friend Class formRemote
         response_size = (CInt("&H0" & frmMemConfig.F_F5_L.Text) - CInt("&H0" & frmMemConfig.F_F5_F.Text)) * 3
         receive_size = response_size
         File.ProgressBar1.Value = 0
-        receive_data_Renamed = ""
+        receive_data = ""
         ch_data = ""
-        If Command_Send2(command_Renamed) = 1 Then
+        If Command_Send2(command) = 1 Then
         Else
             over_min = Time_Out_Set_Fun - 1
             Timer1.Interval = 60000
@@ -322,8 +322,8 @@ Partial Friend Class formRemote
 
                     System.Windows.Forms.Application.DoEvents()
                     Timer1.Enabled = False
-                    receive_data_Renamed = receive_data_Renamed & ch_data
-                    receive_size = Len(receive_data_Renamed)
+                    receive_data = receive_data & ch_data
+                    receive_size = Len(receive_data)
                     ' A zero estimate is replaced by the first chunk's length to avoid dividing by
                     ' zero, so progress jumps straight to 100.
                     If response_size = 0 Then response_size = receive_size
@@ -341,7 +341,7 @@ Partial Friend Class formRemote
                             System.Windows.Forms.Application.DoEvents()
                         End If
                     End If
-                    If (InStr(receive_data_Renamed, "[C]") Or InStr(receive_data_Renamed, "%") Or InStr(receive_data_Renamed, "[D]") Or time_out) Then
+                    If (InStr(receive_data, "[C]") Or InStr(receive_data, "%") Or InStr(receive_data, "[D]") Or time_out) Then
                         Exit Do
                     End If
                     ' Restarting the timer on every chunk makes the timeout measure silence since
@@ -354,10 +354,10 @@ Partial Friend Class formRemote
                 End If
             Loop
             ' Any end marker is acknowledged with "@" (&H40) before the final read.
-            If (InStr(receive_data_Renamed, "[C]") Or InStr(receive_data_Renamed, "%") Or InStr(receive_data_Renamed, "[D]")) Then
+            If (InStr(receive_data, "[C]") Or InStr(receive_data, "%") Or InStr(receive_data, "[D]")) Then
                 rtn_status = Send(COM_MODE, Chr(&H40))
             End If
-            If (InStr(receive_data_Renamed, "[D]")) Then
+            If (InStr(receive_data, "[D]")) Then
                 ' "[D]" makes later commands replay through Dummy_Recv instead of talking to the
                 ' device.
                 Dummy_Cmd_Flag = True
@@ -372,27 +372,27 @@ Partial Friend Class formRemote
             ' Length 0 appends whatever arrived after the end marker; a failed read is ignored.
             rtn_status = Receive(COM_MODE, 0, ch_data)
             If rtn_status Then
-                receive_data_Renamed = receive_data_Renamed & ch_data
+                receive_data = receive_data & ch_data
             End If
             If COM_MODE = 3 Then
                 Call airUSB.USB_SetTimeout(Module1.TIME_OUT_SEC, Module1.TIME_OUT_SEC / 2)
             End If
             If time_out Then
-                receive_data_Renamed = ""
+                receive_data = ""
                 tout_err_msg = "111:AF930 Time Out 01"
             Else
-                If InStr(receive_data_Renamed, "%") Then
+                If InStr(receive_data, "%") Then
                     If command_mode > 0 Then
-                        command_err = VB.Left(receive_data_Renamed, InStr(receive_data_Renamed, "%") - 1)
+                        command_err = VB.Left(receive_data, InStr(receive_data, "%") - 1)
                     Else
-                        rtn = MsgBox(VB.Left(receive_data_Renamed, InStr(receive_data_Renamed, "%") - 1), MsgBoxStyle.Critical Or MsgBoxStyle.OkOnly, "AF930 ERROR")
+                        rtn = MsgBox(VB.Left(receive_data, InStr(receive_data, "%") - 1), MsgBoxStyle.Critical Or MsgBoxStyle.OkOnly, "AF930 ERROR")
                     End If
                     Call Reset_ESC()
                 End If
                 If File_ACT = "FUNC 42" Then
                     File.ProgressBar1.Value = 100
                 End If
-                Command_Send = receive_data_Renamed
+                Command_Send = receive_data
                 Exit Function
             End If
         End If
@@ -406,17 +406,17 @@ command_send_err:
     ''' all were echoed, otherwise 1 with the reason in tout_err_msg.
     ''' </summary>
     Public Function Command_Send2(ByRef data As String) As Short
-        Dim receive_data_Renamed, index_end As String
+        Dim receive_data, index_end As String
         Dim data_num, result As Short
         Dim command_size As Short
         Dim receive_size As Short
         Dim ch_data As String
         Dim rtn_status As Boolean
-        receive_data_Renamed = ""
+        receive_data = ""
         If Dummy_Cmd_Flag Then
-            If Dummy_Recv(receive_data_Renamed) Then
+            If Dummy_Recv(receive_data) Then
             Else
-                tout_err_msg = VB.Left(receive_data_Renamed, InStr(receive_data_Renamed, "%") - 1)
+                tout_err_msg = VB.Left(receive_data, InStr(receive_data, "%") - 1)
                 Command_Send2 = 1
                 Exit Function
             End If
@@ -447,7 +447,7 @@ command_send_err:
                 If InStr(ch_data, "%") Then
                     rtn_status = Send(COM_MODE, Chr(&H40))
                     result = 3
-                    receive_data_Renamed = receive_data_Renamed & ch_data
+                    receive_data = receive_data & ch_data
                     GoTo command_send2_exit
                 End If
                 If InStr(ch_data, index_end) = 0 Then
@@ -457,7 +457,7 @@ command_send_err:
                         GoTo command_send2_exit
                     Else
                         ' Other non-echo bytes collect until the echo arrives, then are discarded.
-                        receive_data_Renamed = receive_data_Renamed & ch_data
+                        receive_data = receive_data & ch_data
                     End If
                 Else
                     If Len(ch_data) > receive_size Then
@@ -467,7 +467,7 @@ command_send_err:
                         ' getting three bytes starting with the CR leaves the last one.
                         cmdsend2rcvdata = VB.Right(ch_data, Len(ch_data) - InStr(ch_data, index_end) - receive_size + 1)
                     End If
-                    receive_data_Renamed = ""
+                    receive_data = ""
                     Exit Do
                 End If
 
@@ -481,7 +481,7 @@ command_send2_exit:
                 tout_err_msg = "999:Unspported Command."
             Case 3
                 ' Drops the final character of the collected text.
-                tout_err_msg = VB.Left(receive_data_Renamed, Len(receive_data_Renamed) - 1)
+                tout_err_msg = VB.Left(receive_data, Len(receive_data) - 1)
             Case 0
                 GoTo command_send2_exit_ok
         End Select
@@ -497,7 +497,7 @@ command_send2_exit_ok:
     ''' usually belongs in both.
     ''' </summary>
     Public Function Command_SendA(ByRef command As String) As String
-        Dim receive_data_Renamed, ch_data As String
+        Dim receive_data, ch_data As String
         Dim i, i_max, response_size, receive_size As Integer
         Dim Dummydata As String
         Dim wkSize As Integer
@@ -530,7 +530,7 @@ command_send2_exit_ok:
         response_size = (CInt("&H0" & frmMemConfig.F_F5_L.Text) - CInt("&H0" & frmMemConfig.F_F5_F.Text)) * 3
         receive_size = response_size
         File.ProgressBar1.Value = 0
-        receive_data_Renamed = ""
+        receive_data = ""
         ch_data = ""
         If Command_Send2A(command) = 1 Then
         Else
@@ -580,8 +580,8 @@ command_send2_exit_ok:
                 If Len(ch_data) > 0 Then
                     System.Windows.Forms.Application.DoEvents()
                     Timer1.Enabled = False
-                    receive_data_Renamed = receive_data_Renamed & ch_data
-                    receive_size = Len(receive_data_Renamed)
+                    receive_data = receive_data & ch_data
+                    receive_size = Len(receive_data)
                     If response_size = 0 Then response_size = receive_size
                     If File_ACT = "FUNC 42" Then
                         i = Convert.ToInt32(receive_size / response_size * 100)
@@ -595,7 +595,7 @@ command_send2_exit_ok:
                             System.Windows.Forms.Application.DoEvents()
                         End If
                     End If
-                    If (InStr(receive_data_Renamed, "[C]") Or InStr(receive_data_Renamed, "%") Or InStr(receive_data_Renamed, "[D]") Or time_out) Then
+                    If (InStr(receive_data, "[C]") Or InStr(receive_data, "%") Or InStr(receive_data, "[D]") Or time_out) Then
                         Exit Do
                     End If
                     over_min = Time_Out_Set_Fun - 1
@@ -605,10 +605,10 @@ command_send2_exit_ok:
                     System.Windows.Forms.Application.DoEvents()
                 End If
             Loop
-            If (InStr(receive_data_Renamed, "[C]") Or InStr(receive_data_Renamed, "%") Or InStr(receive_data_Renamed, "[D]")) Then
+            If (InStr(receive_data, "[C]") Or InStr(receive_data, "%") Or InStr(receive_data, "[D]")) Then
                 rtn_status = Send(COM_MODE, Chr(&H40))
             End If
-            If (InStr(receive_data_Renamed, "[D]")) Then
+            If (InStr(receive_data, "[D]")) Then
                 Dummy_Cmd_Flag = True
             End If
             Timer1.Enabled = False
@@ -618,27 +618,27 @@ command_send2_exit_ok:
             End If
             rtn_status = Receive(COM_MODE, 0, ch_data)
             If rtn_status Then
-                receive_data_Renamed = receive_data_Renamed & ch_data
+                receive_data = receive_data & ch_data
             End If
             If COM_MODE = 3 Then
                 Call airUSB.USB_SetTimeout(Module1.TIME_OUT_SEC, Module1.TIME_OUT_SEC / 2)
             End If
             If time_out Then
-                receive_data_Renamed = ""
+                receive_data = ""
                 tout_err_msg = "111:AF930 Time Out 01"
             Else
-                If InStr(receive_data_Renamed, "%") Then
+                If InStr(receive_data, "%") Then
                     If command_mode > 0 Then
-                        command_err = VB.Left(receive_data_Renamed, InStr(receive_data_Renamed, "%") - 1)
+                        command_err = VB.Left(receive_data, InStr(receive_data, "%") - 1)
                     Else
-                        rtn = MsgBox(VB.Left(receive_data_Renamed, InStr(receive_data_Renamed, "%") - 1), MsgBoxStyle.Critical Or MsgBoxStyle.OkOnly, "AF930 ERROR")
+                        rtn = MsgBox(VB.Left(receive_data, InStr(receive_data, "%") - 1), MsgBoxStyle.Critical Or MsgBoxStyle.OkOnly, "AF930 ERROR")
                     End If
                     Call Reset_ESC()
                 End If
                 If File_ACT = "FUNC 42" Then
                     File.ProgressBar1.Value = 100
                 End If
-                Command_SendA = receive_data_Renamed
+                Command_SendA = receive_data
                 Exit Function
             End If
         End If

@@ -28,7 +28,7 @@ Partial Friend Class formRemote
         Dim err_code As String
         Dim io_err As Integer
         Dim recvnum As Integer
-        Dim Dummuy_ok As Boolean
+        Dim Dummy_ok As Boolean
         Dim file_created As Boolean
 
         err_code = ""
@@ -37,9 +37,9 @@ Partial Friend Class formRemote
         If Dummy_Cmd_Flag Then
             ' When the pending reply fails, the exact timeout text returns an empty string. Any
             ' other error returns the error text, which is shown or stored without the "%".
-            Dummuy_ok = Dummy_Recv(err_code)
+            Dummy_ok = Dummy_Recv(err_code)
 
-            If Dummuy_ok = False Then
+            If Dummy_ok = False Then
                 If err_code = "111:AF930 Time Out 01%" Then
                     Command_Send5 = ""
                 Else
@@ -244,7 +244,7 @@ Partial Friend Class formRemote
             ' Any status marker ("[C]", "%" or "[D]") is answered by sending "@" to the unit
             ' before the last Receive.
             If InStr(buf, "[C]") Or InStr(buf, "%") Or InStr(buf, "[D]") Then
-                Dummuy_ok = Send(COM_MODE, "@")
+                Dummy_ok = Send(COM_MODE, "@")
             End If
 
             ' "[D]" sets Dummy_Cmd_Flag, so the next call first reads the pending reply through

@@ -62,18 +62,18 @@
     Public Sub New()
         MyBase.New()
         'すべての状態変数を初期化する
-        Class_Initialize_Renamed()
+        Class_Initialize()
     End Sub
 
     ''' <summary>
     ''' App.StartMode is set before Main runs, so Main already sees the value it was started under.
     ''' </summary>
-    Private Sub Class_Initialize_Renamed()
+    Private Sub Class_Initialize()
         App.StartMode = 1
         Call Main()
     End Sub
 
-    Private Sub Class_Terminate_Renamed()
+    Private Sub Class_Terminate()
         'すべての状態変数を消去する
         com_if_exec = True
     End Sub
