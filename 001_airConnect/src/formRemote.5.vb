@@ -297,7 +297,7 @@ Partial Friend Class formRemote
                         ' Only these two return codes count as success. Any other code resets the
                         ' device and returns a 902 error ending in "%", the same shape as a device
                         ' error.
-                        Case CInt(Val("&h" & "00000000")), CInt(Val("&h" & "1FF30020"))
+                        Case 0UI, &H1FF30020UI
                         Case Else
                             Call Reset_ESC()
                             If command_mode > 0 Then
@@ -558,7 +558,7 @@ command_send2_exit_ok:
                 ElseIf Module1.COM_MODE = 3 Then
                     ret_code = airUSB.USB_ReceiveData(ch_data, 0, receive_size)
                     Select Case ret_code
-                        Case CInt(Val("&h" & "00000000")), CInt(Val("&h" & "1FF30020"))
+                        Case 0UI, &H1FF30020UI
                         Case Else
                             Call Reset_ESC()
                             If command_mode > 0 Then
