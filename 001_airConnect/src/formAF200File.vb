@@ -437,7 +437,7 @@ Friend Class formAF200File
                                 intSum = intSum And 255
                                 intSum = intSum Xor 255
 
-                                If intSum <> Val("&H" & Mid(strData_Check_Str2, ((cnt - 1) * 2) + 3, 2)) Then
+                                If intSum <> Val("&H" & Mid(strData_Check_Str2, ((cnt - 1) * 2) + 3, 2)) OrElse Not IsInsideFolder(strRseq_Date, strRseq_Date & "\" & strRseq2_Str) Then
                                     Remote.Reset_ESC()
                                     If (command_mode > 1) Then
                                         command_err = ("133:Format error.")
@@ -541,22 +541,6 @@ Strgoal3:
             blnExist = Send(COM_MODE, "@")
             Remote.Timer1.Enabled = False
             FileClose(1) '閉じる
-
-            If Not IsInsideFolder(strRseq_Date, strRseq_Date & "\" & strRseq2_Str) Then
-                If (command_mode > 0) Then
-                    command_err = ("133:Format error.")
-                Else
-                    intChkSum = MsgBox("133:Format error.", MsgBoxStyle.Exclamation, "AF930 ERROR")
-                End If
-
-                If Dir(strFile, FileAttribute.Normal) <> "" Then
-                    Kill(strFile)
-                End If
-
-                Me.Cursor = System.Windows.Forms.Cursors.Default
-                Close()
-                Exit Sub
-            End If
 
             intRseq_Filesize = FileLen(strFile)
 
