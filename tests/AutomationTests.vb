@@ -308,6 +308,9 @@ Public Class AutomationTests
         Assert.True(E.dosfile_download(PcFile("B35A.TXT", "bundle A" & vbCrLf)), Err())
         Assert.True(E.START_dosfile_download(PcFile("B35B.TXT", "bundle B")), Err())
         Assert.Equal("", WaitEnd())
+        Dim listed As Boolean
+        F.OnForms(Sub() listed = Remote.PC_file.Items.Contains("B35B.TXT"))
+        Assert.True(listed, "B35B.TXT in the file list")
         Assert.True(E.ctrl_dosfile_download(PcFile("C35A.TXT", "control A")), Err())
         Assert.True(E.START_ctrl_dosfile_download(PcFile("C35B.TXT", "control B")), Err())
         Assert.Equal("", WaitEnd())

@@ -167,4 +167,17 @@ Public Class PartsTests
         End Try
         Assert.Null(findNode())
     End Sub
+
+    '----- the parameter records (clsPara) -----
+
+    <Fact>
+    Public Sub ParameterRecords_CloneIntoARecordOfTheirOwnLayout()
+        Dim records As clsByte() = {New _S_Para1K(), New _S_ParaAll(), New _S_ParaAll_2()}
+        For Each r As clsByte In records
+            r.Data(r.Count - 1) = 7
+            Dim copy As Object = CallByName(r, "Clone", CallType.Method)
+            Assert.IsType(r.GetType(), copy)
+            Assert.Equal(r.Data, CType(copy, clsByte).Data)
+        Next
+    End Sub
 End Class

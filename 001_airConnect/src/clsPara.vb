@@ -442,8 +442,8 @@ Public Class _S_Para1K : Inherits clsByte
     '---------------------------------------------------------------------------
     '	複製データを作る
     '---------------------------------------------------------------------------
-    Public Function Clone() As _E_ParaAll
-        Clone = New _E_ParaAll
+    Public Function Clone() As _S_Para1K
+        Clone = New _S_Para1K
         CopyTo(Clone)
     End Function
 
@@ -453,7 +453,7 @@ Public Class _S_Para1K : Inherits clsByte
 
     End Sub
 
-    Public Overloads Sub CopyTo(ByRef obj As _E_ParaAll)
+    Public Overloads Sub CopyTo(ByRef obj As _S_Para1K)
         obj.SetData(_buf)
     End Sub
 
@@ -547,8 +547,8 @@ Public Class _S_ParaAll : Inherits clsByte
     '---------------------------------------------------------------------------
     '	複製データを作る
     '---------------------------------------------------------------------------
-    Public Function Clone() As _E_ParaAll
-        Clone = New _E_ParaAll
+    Public Function Clone() As _S_ParaAll
+        Clone = New _S_ParaAll
         CopyTo(Clone)
     End Function
 
@@ -558,7 +558,7 @@ Public Class _S_ParaAll : Inherits clsByte
 
     End Sub
 
-    Public Overloads Sub CopyTo(ByRef obj As _E_ParaAll)
+    Public Overloads Sub CopyTo(ByRef obj As _S_ParaAll)
         obj.SetData(_buf)
     End Sub
 
@@ -644,8 +644,8 @@ Public Class _S_ParaAll_2 : Inherits clsByte
     '---------------------------------------------------------------------------
     '	複製データを作る
     '---------------------------------------------------------------------------
-    Public Function Clone() As _E_ParaAll
-        Clone = New _E_ParaAll
+    Public Function Clone() As _S_ParaAll_2
+        Clone = New _S_ParaAll_2
         CopyTo(Clone)
     End Function
 
@@ -655,7 +655,7 @@ Public Class _S_ParaAll_2 : Inherits clsByte
 
     End Sub
 
-    Public Overloads Sub CopyTo(ByRef obj As _E_ParaAll)
+    Public Overloads Sub CopyTo(ByRef obj As _S_ParaAll_2)
         obj.SetData(_buf)
     End Sub
 
